@@ -1,0 +1,5 @@
+''' <summary>
+''' This class declares no members.
+''' </summary>
+Class ILLicenseModule
+End Class
