@@ -12,10 +12,10 @@ Public Class ZFactorRCByStandingAndKatz1942
     Public Sub New()
         MyBase.New(PVTEnum.Z_Factor, "Standing and Katz (1942)", "")
 
-        Input(PVTEnum.P, 0, 0, "MPa")
-        Input(PVTEnum.T, 0, 0, "K")
-        Input(PVTEnum.Pcr, 0, 0, "MPa")
-        Input(PVTEnum.Tcr, 0, 0, "K")
+        Input(PVTEnum.Pressure, 0, 0, "MPa")
+        Input(PVTEnum.Temperature, 0, 0, "K")
+        Input(PVTEnum.Pressure_Pseudocritical, 0, 0, "MPa")
+        Input(PVTEnum.Temperature_Pseudocritical, 0, 0, "K")
 
     End Sub
     ''' <summary>
@@ -27,7 +27,7 @@ Public Class ZFactorRCByStandingAndKatz1942
     Protected Overrides Function DoEvaluate(ByRef f As VisualPVTCore.Fluids) As Double
         ' DoEval takes both pressures before both temperatures, which differs from the input order
         ' registered in the constructor.
-        Return DoEval(f.Val(PVTEnum.P), f.Val(PVTEnum.Pcr), f.Val(PVTEnum.T), f.Val(PVTEnum.Tcr))
+        Return DoEval(f.Val(PVTEnum.Pressure), f.Val(PVTEnum.Pressure_Pseudocritical), f.Val(PVTEnum.Temperature), f.Val(PVTEnum.Temperature_Pseudocritical))
     End Function
 
     Public Function DoEval(ByVal P As Double, ByVal P_pcr As Double, ByVal T As Double, ByVal T_pcr As Double) As Double

@@ -7,20 +7,20 @@ Public Class ZFactorRCByDranchuk1974
     Inherits VisualPVTCore.GasCorrelation
 
     Public Sub New()
-        MyBase.New(PVTEnum.Zfactor, "Dranchuk, Abu-Kassem (1975)", "")
+        MyBase.New(PVTEnum.Z_Factor, "Dranchuk, Abu-Kassem (1975)", "")
 
         Input(PVTEnum.Pressure, 0.0, 0.0, "MPa")
         Input(PVTEnum.Temperature, 0.0, 0.0, "K")
 
-        Input(PVTEnum.Ppc, 0.0, 0.0, "MPa")
-        Input(PVTEnum.Tpc, 0.0, 0.0, "K")
+        Input(PVTEnum.Pressure_Pseudocritical, 0.0, 0.0, "MPa")
+        Input(PVTEnum.Temperature_Pseudocritical, 0.0, 0.0, "K")
 
     End Sub
 
     Protected Overrides Function DoEvaluate(ByRef f As VisualPVTCore.Fluids) As Double
 
         Return DoEval(f.Val(PVTEnum.Pressure), f.Val(PVTEnum.Temperature),
-                       f.Val(PVTEnum.Ppc), f.Val(PVTEnum.Tpc))
+                       f.Val(PVTEnum.Pressure_Pseudocritical), f.Val(PVTEnum.Temperature_Pseudocritical))
     End Function
     Public Function DoEval(ByVal P As Double, ByVal T As Double, _
                            ByVal P_pcr As Double, ByVal T_pcr As Double) As Double

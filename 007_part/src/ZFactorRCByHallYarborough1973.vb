@@ -8,15 +8,15 @@ Public Class ZFactorRCByHallYarborough1973
         "Hall & Yarborough (1973)",
         "")
 
-        Input(PVTEnum.PAtm, 13.8, 94.3, "MPa")
-        Input(PVTEnum.TAtm, 310.9, 425.9, "K")
+        Input(PVTEnum.Pressure, 13.8, 94.3, "MPa")
+        Input(PVTEnum.Temperature, 310.9, 425.9, "K")
 
-        Input(PVTEnum.Ppcr, 0, 0, "MPa")
-        Input(PVTEnum.Tpcr, 0, 0, "K")
+        Input(PVTEnum.Pressure_Pseudocritical, 0, 0, "MPa")
+        Input(PVTEnum.Temperature_Pseudocritical, 0, 0, "K")
     End Sub
 
     Protected Overrides Function DoEvaluate(ByRef f As Fluids) As Double
-        Return DoEval(f.Val(PVTEnum.PAtm), f.Val(PVTEnum.TAtm), f.Val(PVTEnum.Ppcr), f.Val(PVTEnum.Tpcr))
+        Return DoEval(f.Val(PVTEnum.Pressure), f.Val(PVTEnum.Temperature), f.Val(PVTEnum.Pressure_Pseudocritical), f.Val(PVTEnum.Temperature_Pseudocritical))
     End Function
 
     Public Function DoEval(P As Double, T As Double, Ppcr As Double, Tpcr As Double) As Double

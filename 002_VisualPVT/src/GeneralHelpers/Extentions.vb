@@ -307,6 +307,16 @@ Module GeneralUtilities
 
 
     ''' <summary>
+    ''' Deletes every file and sub folder in strFolderPath, and keeps the folder itself.
+    ''' </summary>
+    Public Sub DeleteDirectoryContents(ByVal strFolderPath As String)
+        DeleteFiles(strFolderPath, "*")
+        For Each di As IO.DirectoryInfo In New IO.DirectoryInfo(strFolderPath).GetDirectories()
+            di.Delete(True)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Other cells keep their ReadOnly setting, and checkbox cells are reset to False.
     ''' </summary>
     Public Sub MarkRowReadOnly(ByVal row As DataGridViewRow)
@@ -396,14 +406,23 @@ Namespace VisualPVT
 
 <Serializable()> _
 Public Class OilViscosityBy : Inherits OilCorrelation
+    Public Sub New()
+        MyBase.New(PVTEnum.PE4_viscositySaturated, "Viscosity by tests")
+        Input(PVTEnum.Temperature)
+        Input(PVTEnum.Po)
+        Input(PVTEnum.ViscosityBy1_s_Ttes)
+        Input(PVTEnum.ViscosityBy2_s_Ttes)
+        Input(PVTEnum.ViscosityBy3s_Ttes)
+    End Sub
+
     ''' <summary>
     ''' T &lt;= 0.1 takes the first value, 0.1 &lt; T &lt; Po the second, and T &gt;= Po the third.
     ''' If Po &lt;= 0.1 the middle branch never runs.
     ''' </summary>
     Protected Overrides Function DoEvaluate(ByRef data As Fluids) As Double
-        If data.Val(VisualPVTCore.PVTEnum.T) <= 0.1 Then
+        If data.Val(VisualPVTCore.PVTEnum.Temperature) <= 0.1 Then
             Return data.Val(VisualPVTCore.PVTEnum.ViscosityBy1_s_Ttes)
-        ElseIf 0.1 < data.Val(VisualPVTCore.PVTEnum.T) And data.Val(VisualPVTCore.PVTEnum.T) < data.Val(VisualPVTCore.PVTEnum.Po) Then
+        ElseIf 0.1 < data.Val(VisualPVTCore.PVTEnum.Temperature) And data.Val(VisualPVTCore.PVTEnum.Temperature) < data.Val(VisualPVTCore.PVTEnum.Po) Then
             Return data.Val(VisualPVTCore.PVTEnum.ViscosityBy2_s_Ttes)
         Else
             Return data.Val(VisualPVTCore.PVTEnum.ViscosityBy3s_Ttes)

@@ -3,7 +3,13 @@ Partial Public NotInheritable Class AboutBox
 
     Private updater As Updater
 
-    Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub New(ByVal updater As Updater)
+        InitializeComponent()
+        Me.updater = updater
+        txtId_.Text = PvtHelpers.GetMachineCode()
+    End Sub
+
+    Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim t As String
         ' A blank Title attribute falls back to the assembly name, minus anything after its last
@@ -21,7 +27,7 @@ Partial Public NotInheritable Class AboutBox
 
     End Sub
 
-    Private Sub AboutBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub AboutBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.Escape Then
             Me.Close()

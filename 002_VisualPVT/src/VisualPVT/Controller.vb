@@ -9,6 +9,39 @@ Namespace VisualPVT
         Inherits VisualPVTCore.Correlation
 
         ''' <summary>
+        ''' Suffix of the configuration key that holds a fluid's correlation source folder.
+        ''' </summary>
+        Public Const CORR_DIR As String = ".CorrDir"
+
+        ''' <summary>
+        ''' Sub folder of a correlation source folder that holds the compiled correlations.
+        ''' </summary>
+        Public Const DIR_CORR_DLL As String = "Dll"
+
+        ''' <summary>
+        ''' One root factory per property, keyed by the property's number, and the module's unit
+        ''' groups with any definition saved in the configuration applied.
+        ''' </summary>
+        Public Sub New()
+            selRootIndexes = New ArrayList
+            corrTrees = New Collection
+            rootFactories = New Collection
+            For Each id As VisualPVTCore.PVTEnum In [Enum].GetValues(GetType(VisualPVTCore.PVTEnum))
+                rootFactories.Add(New CorrelationFactory, CStr(CInt(id)))
+            Next
+            allUnits = New ArrayList From {
+                VisualPVTCore.unitsPres_, VisualPVTCore.unitsTemp_, VisualPVTCore.unitsDens_,
+                VisualPVTCore.unitsMolMass_, VisualPVTCore.unitsRs_, VisualPVTCore.unitsCo_,
+                VisualPVTCore.unitsFVF_, VisualPVTCore.unitsVisc_, VisualPVTCore.unitsTension_,
+                VisualPVTCore.unitsHeatCapacity_, VisualPVTCore.unitsThermConduct_,
+                VisualPVTCore.unitsMole_, VisualPVTCore.unitsSalinity_, VisualPVTCore.unitsLen_}
+            For Each un As VisualPVTCore.Units In allUnits
+                Dim saved As String = [GetConfig](un.Name)
+                If Not String.IsNullOrEmpty(saved) Then un.FromString(saved)
+            Next
+        End Sub
+
+        ''' <summary>
         ''' Returns the configuration file of the application.
         ''' </summary>
         Private ReadOnly Property CONFIG As System.Configuration.Configuration
@@ -40,6 +73,15 @@ Namespace VisualPVT
                 Return CONFIG.AppSettings.Settings(key).Value
             End Get
         End Property
+
+        ''' <summary>
+        ''' The setting of key converted to the type of def, or def when the key is not set.
+        ''' </summary>
+        Public Function GetConfigDef(Of T)(key As String, def As T) As T
+            Dim val As String = [GetConfig](key)
+            If String.IsNullOrEmpty(val) Then Return def
+            Return CType(CObj(val), T)
+        End Function
 
         ''' --------------------------------------------------------------------
         ''' Summary:
@@ -93,10 +135,9 @@ Namespace VisualPVT
             Get
                 Dim result = [GetConfig](fluidName & CORR_DIR)
                 If Not String.IsNullOrEmpty(result) Then Return result
-                If System.IO.Directory.Exists(fluidName) Then
-                    Dim assemblyPath = Reflection.Assembly.GetExecutingAssembly.Location
-                    Return IO.Path.Combine(IO.Path.GetDirectoryName(assemblyPath), fluidName)
-                End If
+                Dim assemblyPath = Reflection.Assembly.GetExecutingAssembly.Location
+                Dim besideExe = IO.Path.Combine(IO.Path.GetDirectoryName(assemblyPath), fluidName)
+                If System.IO.Directory.Exists(besideExe) Then Return besideExe
 
                 Dim documentsPath = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal)
                 Return IO.Path.Combine(IO.Path.Combine(documentsPath, My.Application.Info.Title), fluidName)
@@ -278,9 +319,9 @@ Namespace VisualPVT
 
             If VisualPVTCore.PVTEnum.PseudoReducedPres = Me.propID_ Or
                VisualPVTCore.PVTEnum.PseudoReducedTemp = Me.propID_ Or
-                VisualPVTCore.PVTEnum.pseudoCriticalPres = Me.propID_ Or
-                VisualPVTCore.PVTEnum.pseudoCriticalTemp = Me.propID_ Then
-                results.Remove(VisualPVTCore.PVTEnum.ZFactor)
+                VisualPVTCore.PVTEnum.Pressure_Pseudocritical = Me.propID_ Or
+                VisualPVTCore.PVTEnum.Temperature_Pseudocritical = Me.propID_ Then
+                results.Remove(VisualPVTCore.PVTEnum.Z_Factor)
 
             End If
             Return results.ToArray

@@ -22,6 +22,21 @@ Public Class CorrelationCompiler
 
     Dim Name_ As String
 
+    ''' <summary>
+    ''' A Visual Basic compiler for the correlations of fluidName that reports through logger. The
+    ''' sources may use the System namespace without importing it.
+    ''' </summary>
+    Public Sub New(ByVal fluidName As String, ByVal logger As Logger)
+        Name_ = fluidName
+        logErr_ = logger
+        YourCodeProvider = New Microsoft.VisualBasic.VBCodeProvider
+        params_ = New CompilerParameters
+        params_.ReferencedAssemblies.Add("System.dll")
+        params_.ReferencedAssemblies.Add("Microsoft.VisualBasic.dll")
+        params_.ReferencedAssemblies.Add(GetType(Correlation).Assembly.Location)
+        Import_ = New ArrayList From {"System"}
+    End Sub
+
     Public Property Import() As ArrayList
         Get
             Return Import_

@@ -43,6 +43,31 @@ Public Class CorrelationEditor
 #End Region
 
     ''' <summary>
+    ''' An editor for the correlations of fluid, opened on file, or on a new correlation when file
+    ''' does not exist. Every property of the fluid may be the root or an input.
+    ''' </summary>
+    Public Sub New(ByVal controller As Controller, ByVal fluid As String, ByVal file As String)
+        InitializeComponent()
+        pvtController = controller
+        corrKind = fluid
+        sourceFile = file
+        fluidData = New Fluids
+        FluidLocalization.LocalizeFluidNames(fluidData)
+        rootItems = New ArrayList
+        pvtItems = New ArrayList
+        For Each id As PVTEnum In [Enum].GetValues(GetType(PVTEnum))
+            If id <> PVTEnum.pvtPoint Then rootItems.Add(id) : pvtItems.Add(id)
+        Next
+        checkedProps = New ArrayList
+        varNames = New ArrayList
+        errorStyle = New TextStyle(Brushes.Red, Nothing, FontStyle.Regular)
+        warningStyle = New TextStyle(Brushes.DarkOrange, Nothing, FontStyle.Regular)
+        successStyle = New TextStyle(Brushes.Green, Nothing, FontStyle.Regular)
+        compiler = New CorrelationCompiler(fluid, AddressOf LogError)
+        LoadEditor()
+    End Sub
+
+    ''' <summary>
     ''' SetChanged runs first so the title and Save button reflect a clean state. LoadCorrelation
     ''' then fills the lists and selects the root before FillGrid and ShowSource read them.
     ''' </summary>

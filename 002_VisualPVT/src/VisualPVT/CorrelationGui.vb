@@ -29,6 +29,11 @@ Public Class CorrelationGui
     Private cboTable_ As ComboBox
     Private txtTable_ As TextBox
 
+    Public Sub New()
+        InitializeComponent()
+        app_ = New Controller
+    End Sub
+
     Public Sub ReInit(ByVal fluidName As String, Optional ByVal msgOn As Boolean = True)
         FluidNameLocalizer.LocalizeFluidNames(fluid_)
 
@@ -552,7 +557,7 @@ Public Class CorrelationGui
                 ' if dirty, or the lower limit.
                 If Not IsNumeric(dgvc.Value) Then
                     If .IsDirty Then
-                        dgvc.Value = GeneralUtilities.RoundSignificant(.Value)
+                        dgvc.Value = GeneralUtilities.RoundSignificant(.Magnitude)
                     Else
                         dgvc.Value = .Inf
                     End If
@@ -728,7 +733,7 @@ Public Class CorrelationGui
         Dim pvt_ As Value
         With ValueCell(row)
             pvt_ = fluid_.Item(inputGrid_.Rows(row).Tag)
-            pvt_.Value = CDbl(.Value)
+            pvt_.Magnitude = CDbl(.Value)
             ' The typed number is stored in the row's previous unit first, then converted to the
             ' unit just picked, and the converted number is shown.
             .Value = GeneralUtilities.RoundToTenPlaces(pvt_.ConvertTo(TextBoxFor(row).Value))

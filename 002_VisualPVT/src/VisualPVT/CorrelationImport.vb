@@ -23,6 +23,14 @@ Public Class CorrelationImport
     ' last opened directory
     Private tmpCorrDir As String
 
+    Private Const _source As String = "*.corr"
+    Private Const _cannotFindFolder As String = "Cannot find the folder '"
+    Private Const _cannotFindSrc As String = "' with the correlation sources."
+    Private Const _folderNotFound As String = "Folder not found"
+    Private Const _correlationsLoaded As String = "Correlations loaded."
+    Private Const _success As String = "Success"
+    Private Const _run As String = "Run"
+
     Public Sub New(ByVal cntr As Controller, ByVal _tmpCorrDir As String)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -94,7 +102,7 @@ Public Class CorrelationImport
         SetGroupBoxText(resultFiles.Count)
 
         ' create correlations directory
-        Dim corrDir = IO.Path.Combine(sourceFolder, _corr)
+        Dim corrDir = IO.Path.Combine(sourceFolder, Controller.DIR_CORR_DLL)
         ' The correlations subfolder is created or emptied only when there is at least one source
         ' file.
         If resultFiles.Length > 0 Then

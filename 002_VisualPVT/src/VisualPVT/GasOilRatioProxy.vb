@@ -46,7 +46,7 @@ Public Class GasOilRatioProxy
             v = f.Item(PVTEnum.bubblePoint).Clone
             ' Only a tabulated pressure below the bubble point replaces it. Otherwise the wrapped
             ' correlation sees the stored bubble point unchanged.
-            If .IsTabulated And .Value < v.Value Then
+            If .IsTabulated And .Magnitude < v.Magnitude Then
                 .CopyTo(f.Item(PVTEnum.bubblePoint))
             End If
         End With

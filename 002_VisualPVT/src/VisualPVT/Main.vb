@@ -11,7 +11,7 @@ Public Class Main
 
     Private corrGui_ As CorrelationGui
     Private _correlKey As String
-    Private _updater As Updater
+    Private _updater As New Updater
 
     Public Sub OnLoad() Handles MyBase.Load
 
@@ -21,13 +21,13 @@ Public Class Main
         Dim iPage As Integer = CInt(Math.Max(0, Math.Min(Me.oilGui_.app_.GetConfigDef(Config.LastTabViewIndex, 0), Me.TabControl1.TabPages.Count - 1)))
         ' Each page is made current before its GUI is initialised, in tab order.
         Me.TabControl1.SelectedIndex = 0
-        Me.oilGui_.ReInit(CorrelKeyOil, True)
+        Me.oilGui_.ReInit(PvtHelpers.OilFluid, True)
         Me.TabControl1.SelectedIndex = 1
-        Me.gasGui_.ReInit(CorrelKeyGas, True)
+        Me.gasGui_.ReInit(PvtHelpers.GasFluid, True)
         Me.TabControl1.SelectedIndex = 2
-        Me.waterGui_.ReInit(CorrelKeyWater, True)
+        Me.waterGui_.ReInit(PvtHelpers.WaterFluid, True)
         Me.TabControl1.SelectedIndex = 3
-        Me.pipeGui_.ReInit(CorrelKeyPipe, True)
+        Me.pipeGui_.ReInit(PvtHelpers.PipeFluid, True)
         Me.TabControl1.SelectedIndex = iPage
         ' Setting SelectedIndex to the value it already has raises no Selected event, for example
         ' when iPage is 3. The explicit call makes sure the current GUI, key and status label are
@@ -46,16 +46,16 @@ Public Class Main
         Select Case iIndex
             Case 0
                 corrGui_ = Me.oilGui_
-                _correlKey = CorrelKeyOil
+                _correlKey = PvtHelpers.OilFluid
             Case 1
                 corrGui_ = Me.gasGui_
-                _correlKey = CorrelKeyGas
+                _correlKey = PvtHelpers.GasFluid
             Case 2
                 corrGui_ = Me.waterGui_
-                _correlKey = CorrelKeyWater
+                _correlKey = PvtHelpers.WaterFluid
             Case 3
                 corrGui_ = Me.pipeGui_
-                _correlKey = CorrelKeyPipe
+                _correlKey = PvtHelpers.PipeFluid
         End Select
 
         m_RefreshCorrInfo()
@@ -84,7 +84,7 @@ Public Class Main
     End Sub
 
     Private Sub m_onUnits(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnits_.Click
-        Dim uw As New UnitsConverter(corrGui_.app_)
+        Dim uw As New UnitsBook(corrGui_.app_)
         uw.ShowDialog()
     End Sub
 
@@ -111,7 +111,7 @@ Public Class Main
         Process.Start("http://www.pvt-tools.example/buy.htm")
     End Sub
 
-    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Main_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             Dim about As New AboutBox(_updater)
             about.ShowDialog()
@@ -121,7 +121,7 @@ Public Class Main
     Private Sub m_setEnglish(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEng_.Click
         btnEng_.Enabled = False
         btnRus_.Enabled = True
-        m_saveLoc(Language.Eng)
+        m_saveLoc(Language.English)
     End Sub
 
     Private Sub m_setRussian(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRus_.Click

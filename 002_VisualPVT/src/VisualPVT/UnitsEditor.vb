@@ -17,6 +17,16 @@ Public Class UnitsEditor
     Dim _CurrentUnit As Unit
     Dim _Modified As Boolean
 
+    Public Sub New(ByVal controller As Controller, ByVal index As Integer)
+        InitializeComponent()
+        _Controller = controller
+        For Each u As Units In controller.UnitsAll
+            cboProp_.Items.Add(u.Name)
+        Next
+        cboProp_.SelectedIndex = index
+        SetModified(False)
+    End Sub
+
     Private Sub cboProp_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboProp_.SelectedIndexChanged
 
         ' The combo index is used directly as an index into UnitsAll, so both lists must be in the
@@ -191,11 +201,11 @@ Public Class UnitsEditor
         SaveData()
     End Sub
 
-    Private Sub UnitsEditor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UnitsEditor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then Me.Close()
     End Sub
 
-    Private Sub UnitsEditor_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub UnitsEditor_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
         Dim i As MsgBoxResult
         If _Modified = False Then Exit Sub
 

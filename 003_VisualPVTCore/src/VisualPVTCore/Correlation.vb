@@ -2,6 +2,38 @@ Namespace VisualPVTCore
 Public Class Fluids
     Private values() As Value
 
+    ''' <summary>
+    ''' One Value per PVTEnum member, named after it and sharing the unit group of its quantity.
+    ''' </summary>
+    Public Sub New()
+        Dim ids As Array = [Enum].GetValues(GetType(PVTEnum))
+        ReDim values(ids.Length - 1)
+        For Each id As PVTEnum In ids
+            values(id) = New Value(UnitsOf(id))
+            values(id).Name = id.ToString
+        Next
+    End Sub
+
+    Private Shared Function UnitsOf(ByVal id As PVTEnum) As Units
+        Select Case id
+            Case PVTEnum.Pressure, PVTEnum.PE4_VapourPressure, PVTEnum.Pb, PVTEnum.bubblePoint, PVTEnum.Pressure_Pseudocritical
+                Return UnitsConverter.unitsPres_
+            Case PVTEnum.Temperature, PVTEnum.Temperature_Pseudocritical
+                Return UnitsConverter.unitsTemp_
+            Case PVTEnum.PE4_densityUnderSaturated, PVTEnum.PE4_densitySaturated
+                Return UnitsConverter.unitsDens_
+            Case PVTEnum.PE4_viscosityUnderSaturated, PVTEnum.PE4_viscositySaturated, PVTEnum.ViscosityBy1_s_Ttes, PVTEnum.ViscosityBy2_s_Ttes, PVTEnum.ViscosityBy3s_Ttes
+                Return UnitsConverter.unitsVisc_
+            Case PVTEnum.Rs, PVTEnum.Rso
+                Return UnitsConverter.unitsRs_
+            Case PVTEnum.BO, PVTEnum.BOB, PVTEnum.Bg, PVTEnum.BgCalc
+                Return UnitsConverter.unitsFVF_
+            Case PVTEnum.Inside_Diameter, PVTEnum.Roughness
+                Return UnitsConverter.unitsLen_
+        End Select
+        Return Nothing
+    End Function
+
     Public Sub CopyTo(ByRef f As Fluids)
         ' Fills the existing slots of f one by one, so f must already hold an array with at least
         ' these bounds.

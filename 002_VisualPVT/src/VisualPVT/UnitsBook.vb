@@ -1,7 +1,7 @@
 Imports GeneralHelpers
 
 Namespace VisualPVT
-Public Class UnitsConverter
+Public Class UnitsBook
     Private mainController As Controller
     Private uSelected As VisualPVTCore.Units
     ''' <summary>
@@ -11,6 +11,15 @@ Public Class UnitsConverter
     Private preFromSelectedIndex As String
     Private preToSelectedIndex As String
     Private doingInternal As Boolean
+
+    Public Sub New(ByVal controller As Controller)
+        InitializeComponent()
+        mainController = controller
+        For Each u As VisualPVTCore.Units In controller.UnitsAll
+            cboProp_.Items.Add(u.Name)
+        Next
+        cboProp_.SelectedIndex = 0
+    End Sub
 
     Private Sub cboProp__SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboProp_.SelectedIndexChanged
         uSelected = mainController.UnitsAll(cboProp_.SelectedIndex)
@@ -85,7 +94,7 @@ Public Class UnitsConverter
         OnSelected()
     End Sub
 
-    Private Sub UnitsBook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub UnitsBook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             Me.Close()
         End If

@@ -1,6 +1,6 @@
 Namespace VisualPVT
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class UnitsConverter
+Partial Class UnitsBook
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
