@@ -102,9 +102,9 @@ Public Class CorrelationCompiler
         Dim bs As String = GeneralHelpers.GeneralUtilities.CapitalizeFirst(Name_) & "Correlation"
         Dim classNameF = ""
         For Each t As Type In asm.GetTypes()
-            ' Matches the base type's full name text, generic arity included, as
-            ' VisualPVTCore.<bs>`1[VisualPVTCore.D]; only the first matching type is used.
-            If t.BaseType.ToString = String.Format("{0}.{1}`1[{0}.D]", BASECLASS, bs) Then
+            ' Matches the base type's full name, as VisualPVTCore.<bs>; only the first matching
+            ' type is used.
+            If t.BaseType.ToString = String.Format("{0}.{1}", BASECLASS, bs) Then
                 classNameF = t.ToString
                 Exit For
             End If

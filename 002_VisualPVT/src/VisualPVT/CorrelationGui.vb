@@ -143,6 +143,7 @@ Public Class CorrelationGui
     ''' </summary>
     Public Sub RefreshGUI()
         Try
+            SetPVTLists()
             Dim config As Boolean = GetConfiguration()
 
             SetGridInput()
@@ -159,6 +160,26 @@ Public Class CorrelationGui
         End Try
 
 
+    End Sub
+
+    ''' <summary>
+    ''' The tree's roots are the properties that have correlations. The input grid's rows are those
+    ''' and every property their correlations need, in PVTEnum order.
+    ''' </summary>
+    Private Sub SetPVTLists()
+        dstPVT_.Clear()
+        srcPVT_.Clear()
+        For Each id As PVTEnum In [Enum].GetValues(GetType(PVTEnum))
+            Dim corrs As ArrayList = app_.GetRootFactory(id).Corrs
+            If corrs.Count = 0 Then Continue For
+            dstPVT_.Add(id)
+            srcPVT_.Add(id)
+            For Each corr As Correlation In corrs
+                srcPVT_.AddRange(corr.GetAllNeeded)
+            Next
+        Next
+        srcPVT_ = GeneralUtilities.Distinct(srcPVT_)
+        srcPVT_.Sort()
     End Sub
 
     Private Sub SetPVTtree()
@@ -265,7 +286,9 @@ Public Class CorrelationGui
         inputGrid_.Rows.Clear()
         ' One row per srcPVT_ entry in the same order. Each row's Tag holds its PVTEnum, which the
         ' handlers read back.
-        inputGrid_.Rows.Add(srcPVT_.Count)
+        If srcPVT_.Count > 0 Then
+            inputGrid_.Rows.Add(srcPVT_.Count)
+        End If
         Dim pvt As PVTEnum
         Dim i As Integer = 0
         Dim dstrow_ As DataGridViewRow
@@ -630,7 +653,7 @@ Public Class CorrelationGui
             End If
 
             sb.Append(String.Format( _
-                           "node [fontsize=12];{0} [shape=rectangle, fontname=verdana, label=""{0}""];{1};" & vbCrLf, _
+                           "node [fontsize=12];""{0}"" [shape=rectangle, fontname=verdana, label=""{0}""];""{1}"" -> ""{0}"";" & vbCrLf, _
                 selName, _
                 parentText))
             CreateSubtree(pvt_i, selName, sb)
