@@ -39,7 +39,9 @@ Public Class ZFactorRCByHallYarborough1973
             Function(z) z -
             ((1 + Y(z) + Y(z) ^ 2 + Y(z) ^ 3) / (1 - Y(z)) ^ 3 - a * Y(z) + b * Y(z) ^ c)
 
-        Dim result = NonlinearSolvers.Solve(fn, 0.0001, 2, 0.0001, 100)
+        ' Y(1) is the z where Y reaches 1; below it (1 - Y)^3 changes sign, so the bracket starts
+        ' just above it.
+        Dim result = NonlinearSolvers.Solve(fn, Y(1) + 0.0001, 2, 0.0001, 100)
 
         Return result
     End Function
