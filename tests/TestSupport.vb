@@ -50,19 +50,62 @@ End Class
 Public Module Reflect
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
 
+    Private Function Member(ByVal target As Object, ByVal name As String) As MemberInfo
+        Dim t = target.GetType()
+        Do Until t.GetMember(name, Flags).Length > 0
+            t = t.BaseType
+        Loop
+        Return t.GetMember(name, Flags)(0)
+    End Function
+
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Try
-            Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+            Return CType(Member(target, name), MethodInfo).Invoke(target, args)
         Catch ex As TargetInvocationException
             Throw ex.InnerException
         End Try
     End Function
 
     Public Function GetField(ByVal target As Object, ByVal name As String) As Object
-        Dim t = target.GetType()
-        Do Until t.GetField(name, Flags) IsNot Nothing
-            t = t.BaseType
-        Loop
-        Return t.GetField(name, Flags).GetValue(target)
+        Return CType(Member(target, name), FieldInfo).GetValue(target)
     End Function
+End Module
+
+''' <summary>Drives a correlation tab as its user does.</summary>
+Public Module TabDriver
+    ''' <summary>A tab for fluid on a shown form, loaded from a clean configuration.</summary>
+    Public Function OpenTab(ByVal fluid As String, Optional ByVal clearConfig As Boolean = True) As VisualPVT.CorrelationGui
+        If clearConfig Then
+            Dim app As New VisualPVT.Controller
+            app.ClearConfig()
+        End If
+        VisualPVTCore.UnitsConverter.RestoreDefaultUnits()
+        Dim gui As New VisualPVT.GasGui With {.Dock = DockStyle.Fill}
+        Dim host As New Form With {.Size = New Size(1200, 700)}
+        host.Controls.Add(gui)
+        host.Show()
+        gui.ReInit(fluid, False)
+        Return gui
+    End Function
+
+    ''' <summary>Ticks a root of the tree with the mouse, which ticks all its correlations.</summary>
+    Public Sub TickRoot(ByVal gui As VisualPVT.CorrelationGui, ByVal text As String)
+        Dim node = gui.corrTree_.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = text)
+        node.Checked = True
+        CallPrivate(gui, "corrTree_AfterCheck", gui.corrTree_, New TreeViewEventArgs(node, TreeViewAction.ByMouse))
+    End Sub
+
+    ''' <summary>The input grid's row of a property.</summary>
+    Public Function InputRow(ByVal gui As VisualPVT.CorrelationGui, ByVal pvt As VisualPVTCore.PVTEnum) As DataGridViewRow
+        Return gui.inputGrid_.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.Tag, VisualPVTCore.PVTEnum) = pvt)
+    End Function
+
+    ''' <summary>Sets the X range: From, To and Step.</summary>
+    Public Sub SetRange(ByVal gui As VisualPVT.CorrelationGui, ByVal from As Double, ByVal [to] As Double, ByVal [step] As Double)
+        With gui.tabGrid_.Rows(0)
+            .Cells(1).Value = from
+            .Cells(2).Value = [to]
+            .Cells(3).Value = [step]
+        End With
+    End Sub
 End Module

@@ -1142,30 +1142,32 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
     ''' </summary>
     Private Sub LoadConfiguration()
         Dim lastBaseDir As Integer = _
-            app_.GetConfig("LastBaseDir")
+            app_.GetConfig(Config.LastTabViewIndex)
         Dim lastrvpath As String = _
-             app_.CorrSrcDir("LastRVPath")
+             app_.CorrSrcDir(OilFluid)
         Dim lastrv2path As String = _
-             app_.CorrSrcDir("LastRV2Path")
+             app_.CorrSrcDir(GasFluid)
         Dim lastgnpath As String = _
-             app_.CorrSrcDir("LastGNPath")
+             app_.CorrSrcDir(WaterFluid)
         Dim lastser2path As String = _
-             app_.CorrSrcDir("LastSER2Path")
+             app_.CorrSrcDir(PipeFluid)
+        Dim language As String = app_.GetConfig(Config.Language)
 
         app_.ClearConfig()
 
         app_.SetConfig( _
-                "LastBaseDir", _
+                Config.LastTabViewIndex, _
                 lastBaseDir)
+        app_.SetConfig(Config.Language, language)
 
 
-        app_.CorrSrcDir("LastRVPath") = _
+        app_.CorrSrcDir(OilFluid) = _
             lastrvpath
-        app_.CorrSrcDir("LastRV2Path") = _
+        app_.CorrSrcDir(GasFluid) = _
              lastrv2path
-        app_.CorrSrcDir("LastGNPath") = _
+        app_.CorrSrcDir(WaterFluid) = _
             lastgnpath
-        app_.CorrSrcDir("LastSER2Path") = _
+        app_.CorrSrcDir(PipeFluid) = _
             lastser2path
         Dim un As Units
         For Each un In app_.UnitsAll

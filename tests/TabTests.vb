@@ -1,0 +1,140 @@
+Imports VisualPVTCore
+Imports VisualPVT
+
+Public Class TabTests
+    ''' <summary>Ticks the four Z-factor correlations and takes pressure from 1 to 20 MPa.</summary>
+    Private Shared Function EvaluateGas() As CorrelationGui
+        Dim gui = OpenTab(PvtHelpers.GasFluid)
+        TickRoot(gui, "Z_Factor")
+        Assert.Equal(4, gui.app_.Count)
+        SetRange(gui, 1, 20, 1)
+        Assert.Equal("MPa", gui.tabGrid_.Rows(0).Cells(4).Value)
+        InputRow(gui, PVTEnum.Temperature).Cells(2).Value = 300
+        InputRow(gui, PVTEnum.Pressure_Pseudocritical).Cells(2).Value = 4.6
+        InputRow(gui, PVTEnum.Temperature_Pseudocritical).Cells(2).Value = 200
+        gui.btnEval_.PerformClick()
+        Return gui
+    End Function
+
+    <Fact>
+    Public Sub EvaluateDrawsOneCurvePerTickedCorrelationAndListsTheResults()
+        Using dialogs As New Dialogs
+            Dim gui = EvaluateGas()
+            Dim curves = gui.chart_.GraphPane.CurveList
+            Assert.Equal(4, curves.Count)
+            Assert.All(curves, Sub(c) Assert.Equal(20, c.Points.Count))
+            Assert.Equal(20, gui.resGrid_.Rows.Count)
+            Assert.Empty(dialogs.Texts)
+            gui.FindForm().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheNextStartRestoresTheSelectionRangeAndInputs()
+        Using dialogs As New Dialogs
+            EvaluateGas().FindForm().Close()
+            Dim gui = OpenTab(PvtHelpers.GasFluid, clearConfig:=False)
+            Assert.Equal(4, gui.app_.Count)
+            Assert.All(gui.corrTree_.Nodes(0).Nodes.Cast(Of TreeNode)(), Sub(n) Assert.True(n.Checked))
+            Assert.Equal({"1", "20", "1", "MPa"}, Enumerable.Range(1, 4).Select(Function(i) CStr(gui.tabGrid_.Rows(0).Cells(i).Value)))
+            Assert.Equal("300", CStr(InputRow(gui, PVTEnum.Temperature).Cells(2).Value))
+            Assert.Equal("4.6", CStr(InputRow(gui, PVTEnum.Pressure_Pseudocritical).Cells(2).Value))
+            Assert.Equal("200", CStr(InputRow(gui, PVTEnum.Temperature_Pseudocritical).Cells(2).Value))
+            Assert.Empty(dialogs.Texts)
+            gui.FindForm().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EvaluateKeepsTheLastTabAndTheLanguage()
+        Using dialogs As New Dialogs
+            Dim app As New Controller
+            app.ClearConfig()
+            app.SetConfig(Config.LastTabViewIndex, "1")
+            app.SetConfig(Config.Language, CStr(Language.Russian))
+            EvaluateGas().FindForm().Close()
+            Assert.Equal(1, app.GetConfigDef(Config.LastTabViewIndex, 0))
+            Assert.Equal(0, app.GetConfigDef(Config.Language, 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheGraphStepDrawsTheDependenciesWithGraphviz()
+        Dim started = Date.Now.AddSeconds(-1)
+        Using dialogs As New Dialogs
+            Dim gui = OpenTab(PvtHelpers.GasFluid)
+            TickRoot(gui, "Z_Factor")
+            Dim dot = IO.Directory.GetFiles(IO.Path.GetTempPath()) _
+                .Where(Function(f) IO.File.GetLastWriteTime(f) >= started) _
+                .Select(Function(f) IO.File.ReadAllText(f)).Last(Function(t) t.StartsWith("digraph g{"))
+            For Each name In {"pressure", "temperature", "pressure_Pseudocritical", "temperature_Pseudocritical"}
+                Assert.Contains(String.Format("""{0}"" -> ""z_Factor""", name), dot)
+            Next
+            Assert.NotNull(gui.corrGraph_.Image)
+            gui.FindForm().Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnitChangesConvertTheRangeAndTheInputs()
+        Using dialogs As New Dialogs
+            Dim gui = OpenTab(PvtHelpers.GasFluid)
+            TickRoot(gui, "Z_Factor")
+            Dim temperature = InputRow(gui, PVTEnum.Temperature)
+            temperature.Cells(2).Value = 300
+            temperature.Cells(3).Value = "°C"
+            CallPrivate(gui, "ConvertInput", temperature.Index)
+            Assert.Equal(26.85, CDbl(temperature.Cells(2).Value), 9)
+            ' Temperature as X: Hall & Yarborough's 310.9 to 425.9 K, shown in °C.
+            gui.tabGrid_.Rows(0).Cells(0).Value = "Temperature"
+            CallPrivate(gui, "ScanPVT")
+            Dim range = gui.tabGrid_.Rows(0)
+            range.Cells(4).Value = "°C"
+            CallPrivate(gui, "ConvertTab")
+            Assert.Equal({37.75, 152.75, 11.5}, {CDbl(range.Cells(1).Value), CDbl(range.Cells(2).Value), Math.Round(CDbl(range.Cells(3).Value), 9)})
+            gui.FindForm().Close()
+        End Using
+    End Sub
+
+    ''' <summary>A correlation for the pseudo-critical pressure, Tpc / 40 MPa per K.</summary>
+    Private Const PpcSource As String = "Imports VisualPVTCore
+Public Class PpcFromTpc
+    Inherits GasCorrelation
+    Public Sub New()
+        MyBase.New(PVTEnum.Pressure_Pseudocritical, ""Ppc from Tpc"", ""MPa"")
+        Input(PVTEnum.Temperature_Pseudocritical, 0, 0, ""K"")
+    End Sub
+    Protected Overrides Function DoEvaluate(ByRef f As Fluids) As Double
+        Return f.Val(PVTEnum.Temperature_Pseudocritical) / 40
+    End Function
+End Class"
+
+    <Fact>
+    Public Sub AChildCorrelationComputesItsInputUntilToEditReleasesIt()
+        Using dialogs As New Dialogs
+            Dim gui = OpenTab(PvtHelpers.GasFluid)
+            Dim ppc = New CorrelationCompiler(PvtHelpers.GasFluid, Sub(m) Throw New Exception(m)).CompileFromSource(PpcSource)
+            gui.app_.AddCorr(ppc, "PpcFromTpc.corr")
+            gui.RefreshGUI()
+            TickRoot(gui, "Z_Factor")
+            Dim row = InputRow(gui, PVTEnum.Pressure_Pseudocritical)
+            Dim choice = CType(row.Cells(1), DataGridViewComboBoxCell)
+            Assert.Equal({"A editar", "Ppc from Tpc"}, choice.Items.Cast(Of String)())
+            choice.Value = "Ppc from Tpc"
+            CallPrivate(gui, "RemoveSelChild", PVTEnum.Pressure_Pseudocritical, 1)
+            Assert.Equal("Ppc from Tpc", gui.app_.GetNode(PVTEnum.Pressure_Pseudocritical).Name)
+            SetRange(gui, 9, 10, 1)
+            InputRow(gui, PVTEnum.Temperature).Cells(2).Value = 300
+            InputRow(gui, PVTEnum.Temperature_Pseudocritical).Cells(2).Value = 200
+            gui.btnEval_.PerformClick()
+            ' The child's 5 MPa is written back, and Z at 10 MPa is taken at reduced pressure 2.
+            Assert.Equal("5", CStr(row.Cells(2).Value))
+            Assert.InRange(gui.chart_.GraphPane.CurveList(2).Points(1).Y, 0.8213, 0.8216)
+            choice.Value = "A editar"
+            CallPrivate(gui, "RemoveSelChild", PVTEnum.Pressure_Pseudocritical, 0)
+            Assert.Null(gui.app_.GetNode(PVTEnum.Pressure_Pseudocritical))
+            Assert.Empty(dialogs.Texts)
+            gui.FindForm().Close()
+        End Using
+    End Sub
+End Class
