@@ -137,4 +137,23 @@ End Class"
             gui.FindForm().Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ThePipeTabEvaluatesColebrookOverAReynoldsNumberRange()
+        Using dialogs As New Dialogs
+            Dim gui = OpenTab(PvtHelpers.PipeFluid)
+            TickRoot(gui, "Friction_Factor")
+            gui.tabGrid_.Rows(0).Cells(0).Value = "Reynolds_Number"
+            CallPrivate(gui, "ScanPVT")
+            SetRange(gui, 10000, 100000, 45000)
+            InputRow(gui, PVTEnum.Inside_Diameter).Cells(2).Value = 100
+            InputRow(gui, PVTEnum.Roughness).Cells(2).Value = 0.05
+            gui.btnEval_.PerformClick()
+            Dim curve = gui.chart_.GraphPane.CurveList.Single()
+            Assert.Equal({10000.0, 55000.0, 100000.0}, Enumerable.Range(0, 3).Select(Function(i) curve.Points(i).X))
+            Assert.InRange(curve.Points(2).Y, 0.020326, 0.020328)
+            Assert.Empty(dialogs.Texts)
+            gui.FindForm().Close()
+        End Using
+    End Sub
 End Class
