@@ -3,8 +3,8 @@ Imports VisualPVT
 
 Public Class TabTests
     ''' <summary>Ticks the four Z-factor correlations and takes pressure from 1 to 20 MPa.</summary>
-    Private Shared Function EvaluateGas() As CorrelationGui
-        Dim gui = OpenTab(PvtHelpers.GasFluid)
+    Private Shared Function EvaluateGas(Optional ByVal clearConfig As Boolean = True) As CorrelationGui
+        Dim gui = OpenTab(PvtHelpers.GasFluid, clearConfig)
         TickRoot(gui, "Z_Factor")
         Assert.Equal(4, gui.app_.Count)
         SetRange(gui, 1, 20, 1)
@@ -52,7 +52,7 @@ Public Class TabTests
             app.ClearConfig()
             app.SetConfig(Config.LastTabViewIndex, "1")
             app.SetConfig(Config.Language, CStr(Language.Russian))
-            EvaluateGas().FindForm().Close()
+            EvaluateGas(clearConfig:=False).FindForm().Close()
             Assert.Equal(1, app.GetConfigDef(Config.LastTabViewIndex, 0))
             Assert.Equal(0, app.GetConfigDef(Config.Language, 1))
         End Using

@@ -41,8 +41,12 @@ Public NotInheritable Class Dialogs
         Loop
     End Sub
 
+    ''' <summary>Also disposes every form still open, so that no finalizer of Mono's meets one.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         ticker.Dispose()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
     End Sub
 End Class
 

@@ -58,7 +58,8 @@ Namespace VisualPVT
         Public Sub ClearConfig()
             Dim conf = CONFIG
             conf.AppSettings.Settings.Clear()
-            conf.Save()
+            ' Saved in full: Mono writes no cleared collection back in the default Modified mode.
+            conf.Save(System.Configuration.ConfigurationSaveMode.Full)
             conf = Nothing
         End Sub
 

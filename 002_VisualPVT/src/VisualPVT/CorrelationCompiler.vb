@@ -62,7 +62,7 @@ Public Class CorrelationCompiler
             Return Nothing
         End If
         If Not String.IsNullOrEmpty(outDllFolder) Then
-            params_.OutputAssembly = IO.Path.Combine(outDllFolder, IO.Path.GetFileNameWithoutExtension(fname) & ".DLL")
+            params_.OutputAssembly = IO.Path.Combine(outDllFolder, IO.Path.GetFileNameWithoutExtension(fname) & ".dll")
         End If
         Return CompileFromSource(IO.File.ReadAllText(fname))
     End Function

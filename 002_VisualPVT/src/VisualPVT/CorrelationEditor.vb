@@ -47,6 +47,9 @@ Public Class CorrelationEditor
     ''' does not exist. Every property of the fluid may be the root or an input.
     ''' </summary>
     Public Sub New(ByVal controller As Controller, ByVal fluid As String, ByVal file As String)
+        ' The designer's text for the name box already raises its change handler.
+        checkedProps = New ArrayList
+        varNames = New ArrayList
         InitializeComponent()
         pvtController = controller
         corrKind = fluid
@@ -58,8 +61,6 @@ Public Class CorrelationEditor
         For Each id As PVTEnum In [Enum].GetValues(GetType(PVTEnum))
             If id <> PVTEnum.pvtPoint Then rootItems.Add(id) : pvtItems.Add(id)
         Next
-        checkedProps = New ArrayList
-        varNames = New ArrayList
         errorStyle = New TextStyle(Brushes.Red, Nothing, FontStyle.Regular)
         warningStyle = New TextStyle(Brushes.DarkOrange, Nothing, FontStyle.Regular)
         successStyle = New TextStyle(Brushes.Green, Nothing, FontStyle.Regular)
@@ -214,10 +215,11 @@ Public Class CorrelationEditor
         Return corr
     End Function
     ''' <summary>
-    ''' Reads the whole file, collects every "CorrLine.&lt;name&gt;:" line in file order into
-    ''' checkedProps, then builds a pattern that expects one "name = ..." parameter line per
-    ''' collected property right after "Public Function Eval(". Returns how many lines come before
-    ''' the Eval header. If no header is found, it clears the editor state and throws.
+    ''' Reads the whole file, collects the property of every "f.Val(VisualPVTCore.PVTEnum.&lt;name&gt;)"
+    ''' argument line that DoEvaluate passes to Eval, in file order, into checkedProps, then builds
+    ''' a pattern that expects one "name As Double" parameter line per collected property right
+    ''' after "Public Overloads Function Eval(". Returns how many lines come before the Eval header.
+    ''' If no header is found, it clears the editor state and throws.
     ''' </summary>
     Private Function ParseSource(ByVal fileName As String) As Integer
         Dim pattern As String
@@ -225,12 +227,12 @@ Public Class CorrelationEditor
         sourceCode = System.IO.File.ReadAllText(fileName)
 
         Const identifier = "[_a-zA-Z]\w*"
-        Const varLine = "\s*(" + identifier + ")\s*=[^\r\n]*"
+        Const varLine = "\s*(" + identifier + ")\s+As\s+Double[^\r\n]*"
 
         Dim regexVars = Function(space As Object, x As Object) String.Format("(?:{0}\s*{1})", space, x)
 
         Dim m As Match
-        m = Regex.Match(sourceCode, "CorrLine\.(" + identifier + "):" + regexVars("\s*", "[^\r\n]*"))
+        m = Regex.Match(sourceCode, "f\.Val\(VisualPVTCore\.PVTEnum\.(" + identifier + ")\)" + regexVars("\s*", "[^\r\n]*"))
 
         Dim sfHeader = New StringBuilder
 
@@ -249,10 +251,10 @@ Public Class CorrelationEditor
             m = m.NextMatch
         Loop
 
-        ' For two properties the pattern becomes "Public Function
-        ' Eval\((?:\r?\n\s*(id)\s*=[^\r\n]*\r?\n\s*(id)\s*=[^\r\n]*)\s*". That gives one capture
-        ' group per property, so varNames(i) lines up with checkedProps(i).
-        pattern = "Public Function Eval\(" + regexVars("\r?\n", sfHeader) + "\s*"
+        ' For two properties the pattern becomes "Public Overloads Function Eval\((?:\r?\n\s*\s*(id)
+        ' \s+As\s+Double[^\r\n]*\r?\n\s*(id)\s+As\s+Double[^\r\n]*)\s*" (without the line break).
+        ' That gives one capture group per property, so varNames(i) lines up with checkedProps(i).
+        pattern = "Public Overloads Function Eval\(" + regexVars("\r?\n", sfHeader) + "\s*"
 
         m = Regex.Match(sourceCode, pattern)
 
@@ -267,9 +269,9 @@ Public Class CorrelationEditor
             varNames.Add(m.Groups(i).Value)
         Next
 
-        ' Counts carriage returns before the match, so CRLF text gives the number of lines that
-        ' precede "Public Function Eval(".
-        Dim lines As Integer = CountChar(Mid(sourceCode, 1, m.Index), ControlChars.Cr)
+        ' Counts line feeds before the match, which gives the number of lines that precede
+        ' "Public Overloads Function Eval(" in LF and CRLF text alike.
+        Dim lines As Integer = CountChar(Mid(sourceCode, 1, m.Index), ControlChars.Lf)
         ' From here on, sourceCode holds only the text the pattern matched, passed through
         ' FormatBlock, and that is what ShowSource puts in the editor.
         sourceCode = FormatBlock(m.Value, "")
@@ -285,7 +287,7 @@ Public Class CorrelationEditor
 
         With New OpenFileDialog
 
-            .Filter = "Correlation Source | cs |"
+            .Filter = "Correlation Source|*.corr"
             .InitialDirectory = pvtController.CorrSrcDir(corrKind)
             .RestoreDirectory = True
 
@@ -322,7 +324,7 @@ Public Class CorrelationEditor
             Dim dialog As New SaveFileDialog
             With dialog
 
-                .Filter = "Correlation Source | cs |"
+                .Filter = "Correlation Source|*.corr"
                 .InitialDirectory = pvtController.CorrSrcDir(corrKind)
                 .RestoreDirectory = True
 
@@ -417,47 +419,47 @@ Public Class CorrelationEditor
     Private Function BuildSource(ByVal body As String) As String
         Const corrClass = "Correlation"
 
-        Const header = "; Defining """ + corrClass + """ object (20,7850)."
+        Const header = "' Defining """ + corrClass + """ object (20,7850)."
 
-        Dim corrType As String = CapitalizeFirst(corrKind) & corrClass
+        Dim corrType As String = "VisualPVTCore." & CapitalizeFirst(corrKind) & corrClass
 
         Dim sf As New System.Text.StringBuilder
         sf.AppendLine(header + GetDefaultFileName())
         sf.AppendLine()
-        sf.AppendLine("Dim CorrLine As " + corrType)
+        sf.AppendLine("Public Class CorrLine : Inherits " + corrType)
         sf.AppendLine()
-        sf.AppendLine("# Region ""Define how the PVTs will be asked (20,7862).""")
-        sf.AppendLine(String.Format("{0}.PropID = {0}.{1}.{2}", rootProp, corrName, fluidData.Item(rootProp).UnitCurr))
+        sf.AppendLine("#Region ""Define how the PVTs will be asked (20,7862).""")
+        sf.AppendLine(String.Format("Public Sub New()" + vbLf + "MyBase.New(VisualPVTCore.PVTEnum.{0}, ""{1}"", ""{2}"")", rootProp, corrName.Replace("""", """"""), fluidData.Item(rootProp).UnitCurr))
         sf.AppendLine()
 
         For Each item As PVTEnum In pvtItems
             If checkedProps.Contains(item.ToString) Then
                 Dim V = fluidData.Item(item)
                 If V.Units.Count > 0 Then
-                    sf.AppendLine(String.Format("CorrLine.{0}: {1}, {2}, """"{3}""""", item, V.Inf, V.Sup, V.UnitCurr))
+                    sf.AppendLine(String.Format("Input(VisualPVTCore.PVTEnum.{0}, {1}, {2}, ""{3}"")", item, V.Inf, V.Sup, V.UnitCurr))
                 Else
-                    sf.AppendLine(String.Format("CorrLine.{0}: {1}, {2}", item, V.Inf, V.Sup))
+                    sf.AppendLine(String.Format("Input(VisualPVTCore.PVTEnum.{0}, {1}, {2})", item, V.Inf, V.Sup))
                 End If
             End If
         Next
-        sf.AppendLine("# End Region")
+        sf.AppendLine("End Sub" + vbLf + "#End Region")
         sf.AppendLine()
 
-        sf.AppendLine("# Region ""Set input array of variables attend (20,7913)."">")
+        sf.AppendLine("#Region ""Set input array of variables attend (20,7913).""")
         sf.AppendLine()
-        sf.AppendLine("CorrLine.Inputs:")
+        sf.AppendLine("Protected Overrides Function DoEvaluate(ByRef f As VisualPVTCore.Fluids) As Double" + vbLf + "Return Eval(")
 
         For Each item As String In checkedProps
-            ' Property names are unique enum names, so only the last one ends without a comma.
+            ' Property names are unique enum names, so only the last one closes the call.
             If item = checkedProps(checkedProps.Count - 1) Then
-                sf.AppendLine(String.Format(vbTab + "{0}", item))
+                sf.AppendLine(String.Format(vbTab + "f.Val(VisualPVTCore.PVTEnum.{0}))", item))
             Else
-                sf.AppendLine(String.Format(vbTab + "{0},", item))
+                sf.AppendLine(String.Format(vbTab + "f.Val(VisualPVTCore.PVTEnum.{0}),", item))
             End If
         Next
 
-        sf.AppendLine()
-        sf.AppendLine("# Region ""Set source code line position on Editor.""")
+        sf.AppendLine("End Function" + vbLf + "#End Region")
+        sf.AppendLine("#Region ""Set source code line position on Editor.""")
         sf.AppendLine()
 
         ' Each AppendLine ends with CR, so this gives the number of lines written before the body.
@@ -466,29 +468,29 @@ Public Class CorrelationEditor
         sf.AppendLine(body)
 
         sf.AppendLine()
-        sf.AppendLine("# Region ""Return new object.""")
+        sf.AppendLine("#End Region" + vbLf + "End Class ' Return new object.")
 
         Return sf.ToString
     End Function
     Private Function BuildTemplate()
         Dim sf As New System.Text.StringBuilder
 
-        sf.AppendLine("Public Function Eval(")
+        sf.AppendLine("Public Overloads Function Eval(")
         For Each item As String In varNames
             ' The entry equal to the last name ends without ", _" and with Append, which closes
             ' the parameter list on that line.
             If item = varNames(varNames.Count - 1) Then
-                sf.Append(String.Format(vbTab + "{0}= CDbl(v({0})._1).Evaluate", item))
+                sf.Append(String.Format(vbTab + "{0} As Double) As Double", item))
             Else
-                sf.AppendLine(String.Format(vbTab + "{0}= CDbl(v({0})._1).Evaluate, _", item))
+                sf.AppendLine(String.Format(vbTab + "{0} As Double, _", item))
             End If
         Next
 
         sf.AppendLine()
         sf.AppendLine()
-        sf.AppendLine(String.Format("{0} Eval = 0.0#", GetShortName(rootProp)))
+        sf.AppendLine(String.Format("Dim {0} As Double = 0.0#", GetShortName(rootProp)))
         sf.AppendLine()
-        sf.AppendLine(Loc("# End Region (20,8159).", ""))
+        sf.AppendLine(Loc("' End Region (20,8159).", ""))
         sf.AppendLine()
         sf.AppendLine(String.Format("Return {0}", GetShortName(rootProp)))
         sf.AppendLine()
