@@ -85,7 +85,7 @@ Public Class UnitsEditor
         ' Filling the box from the list fires this event too; the equality check keeps that from
         ' counting as an edit.
         If txtName_.Text <> _CurrentUnit.Name Then
-            If CanChangeUnit(txtName_.Text) Then
+            If CanChangeUnit(_CurrentUnit.Name) Then
                 _CurrentUnit.Name = txtName_.Text
                 LoadUnitList()
                 SetModified(True)

@@ -158,14 +158,15 @@ Namespace VisualPVTCore
 			Next
 			Return s
 		End Function
-		''' <param name="s">to restore entire units definition from string such as "Pressure|psi|0.069|0"</param>
+		''' <param name="s">to restore entire units definition from string such as "Pressure|psi~1~0|bar~14.50377~0|", as ToString gives it</param>
 		Public Sub FromString(ByVal s As String)
 			Dim p() As String = Split(s, sSeparator_)
 			' Fewer than two fields leaves the group unchanged.
 			If (p.Count < 2) Then
 				Return
 			End If
-			Dim uArr() As String = Split(p(1), sSeparator_)
+			' Every field after the group name is one unit.
+			Dim uArr() As String = p.Skip(1).ToArray()
 			If (uArr.Length > 1) Then
 				Clear()
 				Name_ = p(0)
