@@ -16,8 +16,13 @@ Public Class Updater
 
     Private showAllMessage As Boolean
 
+    ''' <summary>
+    ''' The program's configuration file may name the update database under "Updater"; otherwise
+    ''' the built-in server is used.
+    ''' </summary>
     Public Sub Connect()
-        Connection = New MySqlConnection(CstrCnn)
+        Dim setting = System.Configuration.ConfigurationManager.ConnectionStrings("Updater")
+        Connection = New MySqlConnection(If(setting Is Nothing, CstrCnn, setting.ConnectionString))
         Connection.Open()
         commondObj.Connection = Connection
     End Sub

@@ -12,7 +12,7 @@ Namespace VisualPVTCore
 	Public Module UnitsConverter
 		''' <summary>
 		''' Index into the pair passed to Loc: 0 picks the first (Russian) text, 1 the second
-		''' (English). Any other value makes Loc throw.
+		''' (English), or the other one where that is empty. Any other value makes Loc throw.
 		''' </summary>
 		Public lng_ As Integer = 1
 		Public unitsPres_ As Units = New Units
@@ -47,8 +47,11 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Function Loc(ByVal rus As Object, ByVal eng As Object) As String
 			Dim list() As Object = New Object() {rus, eng}
-			' The pair is built in argument order, so the language index maps directly onto it.
-			Return CStr(MakeArray(list)(lng_))
+			' The pair is built in argument order, so the language index maps directly onto it. A
+			' text left empty, as many of the program's English ones are, gives the other.
+			Dim text As String = CStr(MakeArray(list)(lng_))
+			If String.IsNullOrEmpty(text) Then text = CStr(list(1 - lng_))
+			Return text
 		End Function
 
 		''' <summary>
