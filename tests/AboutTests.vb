@@ -49,19 +49,24 @@ Public Class AboutTests
         Execute("INSERT INTO records (Version, Notes) VALUES (@p0, 'none')", Version)
         Dim notes As New List(Of String)
         Using dialogs As New Dialogs
-            dialogs.Handler = Sub(f) notes.AddRange(CType(f, UpdateInfo).verInfo_.Items.Cast(Of String)())
-            Dim updater As New Updater
-            Check(updater, True, 1)
-            Assert.Equal({"Нових оновлень немає"}, dialogs.Texts)
-            Check(updater, False, 2)
-            Assert.Single(dialogs.Texts)
-            Execute("INSERT INTO records (Version, Notes) VALUES ('99.0.0.0', 'New plots||Faster solver')")
-            Check(updater, False, 3)
-            Assert.Equal({"New plots", "Faster solver"}, notes)
-            Assert.Equal("Info 99.0.0.0", dialogs.Texts.Last())
-            Execute("INSERT INTO records (Version, Notes) VALUES ('0.1.0.0', 'Old')")
-            Check(updater, True, 4)
-            Assert.Equal("Old", notes.Last())
+            Try
+                dialogs.Handler = Sub(f) notes.AddRange(CType(f, UpdateInfo).verInfo_.Items.Cast(Of String)())
+                Dim updater As New Updater
+                Check(updater, True, 1)
+                Assert.Equal({"Нових оновлень немає"}, dialogs.Texts)
+                Check(updater, False, 2)
+                Assert.Single(dialogs.Texts)
+                Execute("INSERT INTO records (Version, Notes) VALUES ('99.0.0.0', 'New plots||Faster solver')")
+                Check(updater, False, 3)
+                Assert.Equal({"New plots", "Faster solver"}, notes)
+                Assert.Equal("Info 99.0.0.0", dialogs.Texts.Last())
+                Execute("INSERT INTO records (Version, Notes) VALUES ('0.1.0.0', 'Old')")
+                Check(updater, True, 4)
+                Assert.Equal("Old", notes.Last())
+            Finally
+                ' An empty table keeps the checks at the start of the other tests silent.
+                Execute("DELETE FROM records")
+            End Try
         End Using
     End Sub
 
@@ -97,7 +102,7 @@ Public Class AboutTests
                 Dim shown As TrialEnd = Nothing
                 Dim copied As String = Nothing
                 dialogs.Handler = Sub(f)
-                                      shown = CType(f, TrialEnd)
+                                      shown = TryCast(f, TrialEnd)
                                       shown.btnCopy_.PerformClick()
                                       copied = Clipboard.GetText()
                                   End Sub

@@ -156,4 +156,15 @@ End Class"
             gui.FindForm().Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ATabWithoutASavedSelectionOffersNothingToEvaluate()
+        Using dialogs As New Dialogs
+            Dim gui = OpenTab(PvtHelpers.GasFluid)
+            Assert.False(gui.btnEval_.Enabled)
+            Assert.False(gui.inputGrid_.Enabled)
+            TickRoot(gui, "Z_Factor")
+            Assert.True(gui.btnEval_.Enabled)
+        End Using
+    End Sub
 End Class

@@ -94,11 +94,16 @@ Public Class UnitsTests
     End Sub
 
     <Fact>
-    Public Sub TheStartUsesTheStoredLanguage()
+    Public Sub TheLanguageChosenInTheMenuIsUsedAtTheNextStart()
         Dim app As New Controller
         app.ClearConfig()
-        app.SetConfig(Config.Language, CStr(Language.Russian))
         Try
+            Using dialogs As New Dialogs, main As New Main
+                main.Show()
+                main.btnRus_.PerformClick()
+                Assert.False(main.btnRus_.Enabled)
+            End Using
+            Assert.Equal(CStr(Language.Russian), app.GetConfig(Config.Language))
             Dim start As New Global.My.MyApplication
             CallPrivate(start, "MyApplication_Startup", start, New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({})))
             Assert.Equal(0, UnitsConverter.lng_)

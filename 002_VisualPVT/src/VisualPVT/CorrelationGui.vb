@@ -1221,7 +1221,7 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
     Private Function GetConfiguration() As Boolean
         Try
 
-            selPvt_ = CInt(Me("Pvt"))
+            selPvt_ = Integer.Parse(Me("Pvt"))
             fluidPVT_ = _
                 CInt(Me("FluidPVT"))
             fluidInf_ = GeneralUtilities.ParseNumber(Me("FluidInf"))
