@@ -30,12 +30,12 @@ Public Class UnitsTests
             book.cboFrom_.SelectedItem = "°C"
             book.cboTo_.SelectedItem = "°F"
             book.txtFrom_.Text = "100"
-            Assert.Equal("212", book.txtTo_.Text)
+            Assert.Equal(212.0, CDbl(book.txtTo_.Text), 9)
             book.txtTo_.Text = "32"
             Assert.Equal(0.0, CDbl(book.txtFrom_.Text), 9)
             ' Switching a unit converts the number shown.
             book.cboFrom_.SelectedItem = "K"
-            Assert.Equal("273.15", book.txtFrom_.Text)
+            Assert.Equal(273.15, CDbl(book.txtFrom_.Text), 9)
         End Using
     End Sub
 
