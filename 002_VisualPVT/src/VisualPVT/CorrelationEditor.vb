@@ -251,9 +251,9 @@ Public Class CorrelationEditor
             m = m.NextMatch
         Loop
 
-        ' For two properties the pattern becomes "Public Overloads Function Eval\((?:\r?\n\s*\s*(id)
-        ' \s+As\s+Double[^\r\n]*\r?\n\s*(id)\s+As\s+Double[^\r\n]*)\s*" (without the line break).
-        ' That gives one capture group per property, so varNames(i) lines up with checkedProps(i).
+        ' For two properties the pattern becomes, read as one line, "Public Overloads Function
+        ' Eval\((?:\r?\n\s*\s*(id)\s+As\s+Double[^\r\n]*\r?\n\s*(id)\s+As\s+Double[^\r\n]*)\s*". That
+        ' gives one capture group per property, so varNames(i) lines up with checkedProps(i).
         pattern = "Public Overloads Function Eval\(" + regexVars("\r?\n", sfHeader) + "\s*"
 
         m = Regex.Match(sourceCode, pattern)
@@ -429,7 +429,7 @@ Public Class CorrelationEditor
         sf.AppendLine("Public Class CorrLine : Inherits " + corrType)
         sf.AppendLine()
         sf.AppendLine("#Region ""Define how the PVTs will be asked (20,7862).""")
-        sf.AppendLine(String.Format("Public Sub New()" + vbLf + "MyBase.New(VisualPVTCore.PVTEnum.{0}, ""{1}"", ""{2}"")", rootProp, corrName.Replace("""", """"""), fluidData.Item(rootProp).UnitCurr))
+        sf.AppendLine(String.Format("Public Sub New()" + vbLf + "MyBase.New(VisualPVTCore.PVTEnum.{0}, ""{1}"", ""{2}"")", rootProp, corrName, fluidData.Item(rootProp).UnitCurr))
         sf.AppendLine()
 
         For Each item As PVTEnum In pvtItems
