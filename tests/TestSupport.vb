@@ -84,7 +84,7 @@ Public Module TabDriver
             app.ClearConfig()
         End If
         VisualPVTCore.UnitsConverter.RestoreDefaultUnits()
-        Dim gui As New VisualPVT.GasGui With {.Dock = DockStyle.Fill}
+        Dim gui As New VisualPVT.CorrelationGui With {.Dock = DockStyle.Fill}
         Dim host As New Form With {.Size = New Size(1200, 700)}
         host.Controls.Add(gui)
         host.Show()
