@@ -66,6 +66,7 @@ Public Class TabTests
             TickRoot(gui, "Z_Factor")
             Dim dot = IO.Directory.GetFiles(IO.Path.GetTempPath()) _
                 .Where(Function(f) IO.File.GetLastWriteTime(f) >= started) _
+                .OrderBy(Function(f) IO.File.GetLastWriteTimeUtc(f)) _
                 .Select(Function(f) IO.File.ReadAllText(f)).Last(Function(t) t.StartsWith("digraph g{"))
             For Each name In {"pressure", "temperature", "pressure_Pseudocritical", "temperature_Pseudocritical"}
                 Assert.Contains(String.Format("""{0}"" -> ""z_Factor""", name), dot)
