@@ -558,6 +558,7 @@ Public Class CorrelationEditor
     End Sub
     Private Sub codeInput__CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles codeInput_.CellContentClick
         If e.RowIndex >= 0 And e.ColumnIndex = 1 Then
+            codeInput_.EndEdit()
             ToggleRow(e.RowIndex)
         End If
     End Sub
@@ -723,6 +724,7 @@ Public Class CorrelationEditor
     End Sub
     Private Sub OnUnitChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         codeInput_.NotifyCurrentCellDirty(True)
+        codeInput_.CommitEdit(DataGridViewDataErrorContexts.Commit)
         ConvertRowUnits(codeInput_.CurrentCell.RowIndex)
     End Sub
     Private Sub ConvertRowUnits(ByVal rowIndex As Integer)

@@ -949,11 +949,13 @@ Public Class CorrelationGui
     Private Sub Table1_SelectedIndexChanged( _
     ByVal sender As System.Object, ByVal e As System.EventArgs)
         tabGrid_.NotifyCurrentCellDirty(True)
+        tabGrid_.CommitEdit(DataGridViewDataErrorContexts.Commit)
         ScanPVT()
     End Sub
     Private Sub TabUnits_SelectedIndexChanged( _
     ByVal sender As System.Object, ByVal e As System.EventArgs)
         tabGrid_.NotifyCurrentCellDirty(True)
+        tabGrid_.CommitEdit(DataGridViewDataErrorContexts.Commit)
         ConvertTab()
     End Sub
 
@@ -1048,6 +1050,7 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         inputGrid_.NotifyCurrentCellDirty( _
             True)
+        inputGrid_.CommitEdit(DataGridViewDataErrorContexts.Commit)
 
         RemoveSelChild( _
             inputGrid_.CurrentRow.Tag, _
@@ -1062,6 +1065,7 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         inputGrid_.NotifyCurrentCellDirty( _
             True)
+        inputGrid_.CommitEdit(DataGridViewDataErrorContexts.Commit)
         ConvertInput(inputGrid_.CurrentCell.RowIndex)
     End Sub
 #End Region
