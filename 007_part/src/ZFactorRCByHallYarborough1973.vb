@@ -37,7 +37,7 @@ Public Class ZFactorRCByHallYarborough1973
         ' z minus the equation-of-state value built from Y(z), so its root is the Z factor.
         Dim fn As Func(Of Double, Double) =
             Function(z) z -
-            ((1 + Y(z) + Y(z) ^ 2 + Y(z) ^ 3) / (1 - Y(z)) ^ 3 - a * Y(z) + b * Y(z) ^ c)
+            ((1 + Y(z) + Y(z) ^ 2 - Y(z) ^ 3) / (1 - Y(z)) ^ 3 - a * Y(z) + b * Y(z) ^ c)
 
         ' Y(1) is the z where Y reaches 1; below it (1 - Y)^3 changes sign, so the bracket starts
         ' just above it.

@@ -93,11 +93,11 @@ Namespace VisualPVTCore
 				.Name = Loc("Давление", "Press.")
 				' The first unit added becomes the group's base.
 				.Add("Pa", 1, 0)
-				.Add("MPa", 0.000001, 0)
-				.Add("atm", 0.006895, 0)
-				.Add("bar", 0.1, 0)
-				.Add("kgf/cm^2", 0.101325, 0)
-				.Add("at", 0.0980665, 0)
+				.Add("MPa", 1000000, 0)
+				.Add("atm", 101325, 0)
+				.Add("bar", 1000000 / CoMPa2bar, 0)
+				.Add("kgf/cm^2", 98066.5, 0)
+				.Add("at", 98066.5, 0)
 			End With
 		End Sub
 
@@ -125,7 +125,7 @@ Namespace VisualPVTCore
 				.Name = Loc("Плотность", "Density")
 				.Add("kg/m^3", 1, 0)
 				.Add("g/cm^3", 1000, 0)
-				.Add("lb/ft^3", 0.062428, 0)
+				.Add("lb/ft^3", 16.018463, 0)
 			End With
 		End Sub
 
@@ -137,7 +137,7 @@ Namespace VisualPVTCore
 				.Clear()
 				.Name = Loc("Молярная масса", "MolMass")
 				.Add("g/mol", 1, 0)
-				.Add("kg/kmol", 1000, 0)
+				.Add("kg/kmol", 1, 0)
 			End With
 		End Sub
 		''' <summary>
@@ -148,7 +148,7 @@ Namespace VisualPVTCore
 				.Clear()
 				.Name = Loc("Газосодержание", "Gas-oil ratio")
 				.Add("m^3/m^3", 1, 0)
-				.Add("scf/bbl", 0.1801, 0)
+				.Add("scf/bbl", 0.0283168 / 0.158987, 0)
 			End With
 		End Sub
 		''' <summary>
@@ -159,9 +159,9 @@ Namespace VisualPVTCore
 				.Clear()
 				.Name = Loc("Сжимаемость", "Compress.")
 				.Add("1/Pa", 1, 0)
-				.Add("1/MPa", 1000000, 0)
-				.Add("1/psi", 145.0377, 0)
-				.Add("1/bar", CoMPa2bar, 0)
+				.Add("1/MPa", 0.000001, 0)
+				.Add("1/psi", 1 / 6894.757, 0)
+				.Add("1/bar", CoMPa2bar / 1000000, 0)
 			End With
 		End Sub
 
@@ -173,7 +173,7 @@ Namespace VisualPVTCore
 				.Clear()
 				.Name = Loc("Объемный коэф.нефти", "FVF")
 				.Add("m^3/m^3", 1, 0)
-				.Add("bbl/bbl", 6.289811, 0)
+				.Add("bbl/bbl", 1, 0)
 			End With
 		End Sub
 		''' <summary>
@@ -184,8 +184,8 @@ Namespace VisualPVTCore
 				.Clear()
 				.Name = Loc("Вязкость", "Visc.")
 				.Add("Pa*s", 1, 0)
-				.Add("cP", 1, 0)
-				.Add("mPa*s", 1000, 0)
+				.Add("cP", 0.001, 0)
+				.Add("mPa*s", 0.001, 0)
 			End With
 		End Sub
 
@@ -239,6 +239,7 @@ Namespace VisualPVTCore
 				.Name = Loc("Длина", "Length")
 				.Add("m", 1, 0)
 				.Add("km", 1000, 0)
+				.Add("mm", 0.001, 0)
 			End With
 		End Sub
 		''' <returns>API or relative density</returns>
