@@ -17,22 +17,22 @@ Public Class CorrelationTests
     End Function
 
     ''' <summary>
-    ''' 9.2 MPa over 4.6 MPa and 26.85 °C (300 K) over 200 K: reduced pressure 2 and temperature 1.5,
-    ''' where the Standing and Katz chart reads Z near 0.82. The temperature reaches the correlation
-    ''' converted into its own kelvins.
+    ''' 9.2 MPa (or 18.4) over 4.6 MPa and 26.85 °C (300 K) over 200 K: reduced pressure 2 (or 4)
+    ''' and temperature 1.5, where the Standing and Katz chart reads Z near 0.82 (or 0.77). The
+    ''' temperature reaches the correlation converted into its own kelvins.
     ''' </summary>
     <Theory>
-    <InlineData("ZFactorRCByStandingAndKatz1942", 0.82147)>
-    <InlineData("ZFactorRCByDranchuk1974", 0.82063)>
-    <InlineData("ZFactorRCByDranchukAbuKassem1975", 0.82147)>
-    <InlineData("ZFactorRCByHallYarborough1973", 0.82283)>
-    Public Sub GasZFactorAtReducedPressure2AndTemperature1_5(ByVal name As String, ByVal z As Double)
+    <InlineData("ZFactorRCByStandingAndKatz1942", 9.2, 0.82147)>
+    <InlineData("ZFactorRCByDranchuk1974", 9.2, 0.82063)>
+    <InlineData("ZFactorRCByDranchukAbuKassem1975", 9.2, 0.82147)>
+    <InlineData("ZFactorRCByHallYarborough1973", 18.4, 0.7734)>
+    Public Sub GasZFactorAtReducedTemperature1_5(ByVal name As String, ByVal pressure As Double, ByVal z As Double)
         Dim corr = Load(PvtHelpers.GasFluid, name)
         Dim f As New Fluids
         f.Item(PVTEnum.Pressure).ConvertTo("MPa")
         f.Item(PVTEnum.Pressure_Pseudocritical).ConvertTo("MPa")
         f.Item(PVTEnum.Temperature).ConvertTo("°C")
-        f.Val(PVTEnum.Pressure) = 9.2
+        f.Val(PVTEnum.Pressure) = pressure
         f.Val(PVTEnum.Pressure_Pseudocritical) = 4.6
         f.Val(PVTEnum.Temperature) = 26.85
         f.Val(PVTEnum.Temperature_Pseudocritical) = 200

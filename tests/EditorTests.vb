@@ -10,11 +10,9 @@ Public Class EditorTests
         Return ed.codeInput_.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.Tag, PVTEnum) = pvt)
     End Function
 
-    ''' <summary>Ticks the input row of pvt as a click on its check box does.</summary>
+    ''' <summary>Ticks the input row of pvt with a click on its check box.</summary>
     Private Shared Sub Tick(ByVal ed As CorrelationEditor, ByVal pvt As PVTEnum)
-        Dim r = Row(ed, pvt)
-        r.Cells(1).Value = True
-        CallPrivate(ed, "ToggleRow", r.Index)
+        Click(Row(ed, pvt).Cells(1))
     End Sub
 
     ''' <summary>
@@ -28,8 +26,7 @@ Public Class EditorTests
         Tick(ed, PVTEnum.Pressure)
         Tick(ed, PVTEnum.Temperature)
         Dim t = Row(ed, PVTEnum.Temperature)
-        t.Cells(4).Value = "°C"
-        CallPrivate(ed, "ConvertRowUnits", t.Index)
+        Choose(t.Cells(4), "°C")
         t.Cells(2).Value = 10
         t.Cells(3).Value = 90
         ed.editCorrName_.Text = "Ratio"

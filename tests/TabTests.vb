@@ -77,22 +77,27 @@ Public Class TabTests
     End Sub
 
     <Fact>
-    Public Sub UnitChangesConvertTheRangeAndTheInputs()
+    Public Sub UnitChoicesConvertTheRangeAndTheInputsAndLeaveZAsItWas()
         Using dialogs As New Dialogs
             Dim gui = OpenTab(PvtHelpers.GasFluid)
             TickRoot(gui, "Z_Factor")
+            SetRange(gui, 4.6, 18.4, 4.6)
             Dim temperature = InputRow(gui, PVTEnum.Temperature)
             temperature.Cells(2).Value = 300
-            temperature.Cells(3).Value = "°C"
-            CallPrivate(gui, "ConvertInput", temperature.Index)
-            Assert.Equal(26.85, CDbl(temperature.Cells(2).Value), 9)
-            ' Temperature as X: Hall & Yarborough's 310.9 to 425.9 K, shown in °C.
-            gui.tabGrid_.Rows(0).Cells(0).Value = "Temperature"
-            CallPrivate(gui, "ScanPVT")
+            InputRow(gui, PVTEnum.Pressure_Pseudocritical).Cells(2).Value = 4.6
+            InputRow(gui, PVTEnum.Temperature_Pseudocritical).Cells(2).Value = 200
+            gui.btnEval_.PerformClick()
+            Dim z = Function() gui.chart_.GraphPane.CurveList.Select(Function(c) Enumerable.Range(0, c.Points.Count).Select(Function(i) Math.Round(c.Points(i).Y, 9)).ToArray()).ToArray()
+            Dim before = z()
             Dim range = gui.tabGrid_.Rows(0)
-            range.Cells(4).Value = "°C"
-            CallPrivate(gui, "ConvertTab")
-            Assert.Equal({37.75, 152.75, 11.5}, {CDbl(range.Cells(1).Value), CDbl(range.Cells(2).Value), Math.Round(CDbl(range.Cells(3).Value), 9)})
+            Choose(range.Cells(4), "bar")
+            Assert.Equal({46.0, 184.0}, {CDbl(range.Cells(1).Value), CDbl(range.Cells(2).Value)})
+            range.Cells(3).Value = 46
+            Choose(temperature.Cells(3), "°C")
+            Assert.Equal(26.85, CDbl(temperature.Cells(2).Value), 9)
+            gui.btnEval_.PerformClick()
+            Assert.Equal(before, z())
+            Assert.Empty(dialogs.Texts)
             gui.FindForm().Close()
         End Using
     End Sub
@@ -121,8 +126,7 @@ End Class"
             Dim row = InputRow(gui, PVTEnum.Pressure_Pseudocritical)
             Dim choice = CType(row.Cells(1), DataGridViewComboBoxCell)
             Assert.Equal({"A editar", "Ppc from Tpc"}, choice.Items.Cast(Of String)())
-            choice.Value = "Ppc from Tpc"
-            CallPrivate(gui, "RemoveSelChild", PVTEnum.Pressure_Pseudocritical, 1)
+            Choose(choice, "Ppc from Tpc")
             Assert.Equal("Ppc from Tpc", gui.app_.GetNode(PVTEnum.Pressure_Pseudocritical).Name)
             SetRange(gui, 9, 10, 1)
             InputRow(gui, PVTEnum.Temperature).Cells(2).Value = 300
@@ -131,9 +135,12 @@ End Class"
             ' The child's 5 MPa is written back, and Z at 10 MPa is taken at reduced pressure 2.
             Assert.Equal("5", CStr(row.Cells(2).Value))
             Assert.InRange(gui.chart_.GraphPane.CurveList(2).Points(1).Y, 0.8213, 0.8216)
-            choice.Value = "A editar"
-            CallPrivate(gui, "RemoveSelChild", PVTEnum.Pressure_Pseudocritical, 0)
+            ' Released, the child leaves a typed 4.6 MPa as it stands.
+            Choose(choice, "A editar")
             Assert.Null(gui.app_.GetNode(PVTEnum.Pressure_Pseudocritical))
+            row.Cells(2).Value = 4.6
+            gui.btnEval_.PerformClick()
+            Assert.Equal("4.6", CStr(row.Cells(2).Value))
             Assert.Empty(dialogs.Texts)
             gui.FindForm().Close()
         End Using
@@ -144,9 +151,9 @@ End Class"
         Using dialogs As New Dialogs
             Dim gui = OpenTab(PvtHelpers.PipeFluid)
             TickRoot(gui, "Friction_Factor")
-            gui.tabGrid_.Rows(0).Cells(0).Value = "Reynolds_Number"
-            CallPrivate(gui, "ScanPVT")
+            Choose(gui.tabGrid_.Rows(0).Cells(0), "Reynolds_Number")
             SetRange(gui, 10000, 100000, 45000)
+            Assert.Equal("mm", InputRow(gui, PVTEnum.Inside_Diameter).Cells(3).Value)
             InputRow(gui, PVTEnum.Inside_Diameter).Cells(2).Value = 100
             InputRow(gui, PVTEnum.Roughness).Cells(2).Value = 0.05
             gui.btnEval_.PerformClick()

@@ -104,6 +104,28 @@ Public Module TabDriver
         Return gui.inputGrid_.Rows.Cast(Of DataGridViewRow)().First(Function(r) CType(r.Tag, VisualPVTCore.PVTEnum) = pvt)
     End Function
 
+    ''' <summary>
+    ''' Picks text in a combo cell as its user does: the cell made current and put in edit mode,
+    ''' then the selection changed in the grid's editing control.
+    ''' </summary>
+    Public Sub Choose(ByVal cell As DataGridViewCell, ByVal text As String)
+        Dim grid = cell.DataGridView
+        grid.CurrentCell = cell
+        grid.BeginEdit(True)
+        Dim combo = CType(grid.EditingControl, ComboBox)
+        combo.SelectedIndex = combo.Items.IndexOf(text)
+    End Sub
+
+    ''' <summary>Clicks the middle of a cell with the left button, as the grid receives a click.</summary>
+    Public Sub Click(ByVal cell As DataGridViewCell)
+        Dim grid = cell.DataGridView
+        Dim r = grid.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False)
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+        For Each name In {"OnMouseDown", "OnMouseClick", "OnMouseUp"}
+            CallPrivate(grid, name, args)
+        Next
+    End Sub
+
     ''' <summary>Sets the X range: From, To and Step.</summary>
     Public Sub SetRange(ByVal gui As VisualPVT.CorrelationGui, ByVal from As Double, ByVal [to] As Double, ByVal [step] As Double)
         With gui.tabGrid_.Rows(0)

@@ -22,10 +22,24 @@ Public Class UnitsTests
     End Sub
 
     <Fact>
-    Public Sub TheConverterConvertsBetweenTwoUnitsWithAnOffsetBothWays()
+    Public Sub TheConverterConvertsBetweenTwoUnitsBothWays()
         Using dialogs As New Dialogs
             Dim book As New UnitsBook(New Controller)
             book.Show()
+            ' Pressure: 1 MPa is 10 bar and 1,000,000 Pa.
+            book.cboFrom_.SelectedItem = "MPa"
+            book.cboTo_.SelectedItem = "bar"
+            book.txtFrom_.Text = "1"
+            Assert.Equal(10.0, CDbl(book.txtTo_.Text), 9)
+            book.cboTo_.SelectedItem = "Pa"
+            Assert.Equal(1000000.0, CDbl(book.txtTo_.Text), 6)
+            ' Viscosity: 1 cP is 0.001 Pa*s.
+            book.cboProp_.SelectedIndex = 7
+            book.cboFrom_.SelectedItem = "cP"
+            book.cboTo_.SelectedItem = "Pa*s"
+            book.txtFrom_.Text = "1"
+            Assert.Equal(0.001, CDbl(book.txtTo_.Text), 12)
+            ' Temperature, with an offset.
             book.cboProp_.SelectedIndex = 1
             book.cboFrom_.SelectedItem = "°C"
             book.cboTo_.SelectedItem = "°F"
