@@ -22,8 +22,8 @@ Public Class CoreTests
         v.Magnitude = 300 : v.Inf = 273.15 : v.Sup = 373.15
         Assert.Equal(26.85, v.ConvertTo("°C"), 9)
         Assert.Equal({0.0, 100.0}, {Math.Round(v.Inf, 9), Math.Round(v.Sup, 9)})
-        ' An unknown unit leaves the value where it was and gives 0.
-        Assert.Equal(0.0, v.ConvertTo("ft"))
+        ' An unknown unit leaves the value where it was and gives it back.
+        Assert.Equal(26.85, v.ConvertTo("ft"), 9)
         Assert.Equal("°C", v.UnitCurr)
     End Sub
 

@@ -59,6 +59,31 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub UnsavedWorkIsOfferedForSavingAndKeptWhenTheSaveIsLeft()
+        Using dialogs As New Dialogs
+            Dim ed = NewRatio()
+            ' A space typed after the variable: the first capitalizes the name, the second leaves
+            ' the row its own name, which keeps the earlier changes unsaved.
+            ed.codeInput_.CurrentCell = Row(ed, PVTEnum.Pressure).Cells(5)
+            ed.codeInput_.BeginEdit(True)
+            For Each key In "  "
+                ed.codeInput_.EditingControl.Text &= key
+            Next
+            ' New asks before it drops the work; Cancel keeps it.
+            dialogs.Answer = DialogResult.Cancel
+            ed.btnNew_.PerformClick()
+            Assert.Equal({"Exit Confirm"}, dialogs.Texts)
+            Assert.Equal("Ratio", ed.editCorrName_.Text)
+            ' Yes, then no file name: the editor stays open.
+            dialogs.Answer = DialogResult.Yes
+            ed.Close()
+            Assert.Equal({"Exit Confirm", "Exit Confirm", "Save As"}, dialogs.Texts)
+            Assert.False(ed.IsDisposed)
+            ed.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ASourceTheEditorWroteOpensWithItsRootNameInputsRangesAndUnits()
         Using dialogs As New Dialogs
             Dim built = NewRatio()

@@ -7,8 +7,11 @@ Public Class ImportTests
         Dim wnd As New CorrelationImport(app, PvtHelpers.GasFluid)
         wnd.Show()
         wnd.txtFolder_.Text = folder
+        ' The run may touch the form only through Invoke, as the check here makes sure.
+        Control.CheckForIllegalCrossThreadCalls = True
         wnd.btnRun_.PerformClick()
         Dialogs.Pump(Function() wnd.btnBrowse_.Enabled)
+        Control.CheckForIllegalCrossThreadCalls = False
         Return wnd
     End Function
 

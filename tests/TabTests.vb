@@ -24,6 +24,12 @@ Public Class TabTests
             Assert.Equal(4, curves.Count)
             Assert.All(curves, Sub(c) Assert.Equal(20, c.Points.Count))
             Assert.Equal(20, gui.resGrid_.Rows.Count)
+            ' Whole numbers below zero keep their sign in the list.
+            Choose(gui.tabGrid_.Rows(0).Cells(0), "Temperature")
+            Choose(gui.tabGrid_.Rows(0).Cells(4), "°C")
+            SetRange(gui, -10, 10, 10)
+            gui.btnEval_.PerformClick()
+            Assert.Equal({"-10", "0", "10"}, gui.resGrid_.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
             Assert.Empty(dialogs.Texts)
             gui.FindForm().Close()
         End Using

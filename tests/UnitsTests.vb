@@ -104,6 +104,14 @@ Public Class UnitsTests
             dialogs.Answer = DialogResult.No
             editor.Close()
             Assert.NotNull(unitsPres_.Find("atm"))
+            ' Deleting a group's base unit leaves the others converting as before.
+            Dim temperatures As New UnitsEditor(New Controller, 1)
+            temperatures.Show()
+            temperatures.listUnits_.SelectedItem = "K"
+            temperatures.btnDelete_.PerformClick()
+            Assert.Equal("°C", unitsTemp_.UnitBase.Name)
+            Assert.Equal(212.0, unitsTemp_.Convert("°C", "°F", 100), 9)
+            temperatures.Close()
         End Using
     End Sub
 

@@ -109,7 +109,7 @@ Module GeneralUtilities
             val *= sign 'giả định là dương
             Dim DeletedAfterDot As Double = val - Math.Truncate(val)
             ' Whole numbers stop here, which also keeps Log10(0) out of CInt.
-            If DeletedAfterDot = 0 Then Return val
+            If DeletedAfterDot = 0 Then Return sign * val
             ' The fraction is below 1, so nDigits is at least 4. A fraction of 0.00123 gives 7.
             Dim nDigits As Integer = 5 - CInt(Math.Log10(DeletedAfterDot)) - 1
             Return sign * Math.Round(val, Math.Min(nDigits, 10)) 'lấy giới hạn lớn nhất là làm tròn đến 10 chữ số
@@ -174,12 +174,12 @@ Module GeneralUtilities
     Public Function CapitalizeWords(ByVal str As String) As Object
         Dim m As Match
         Dim answer As String = ""
-        m = Regex.Match(str, "([A-Z]+|[A-Z]?[a-z]+)(?=$|[A-Z]|_|\s|\[|\]|\d)")
+        m = Regex.Match(Regex.Replace(str, "\[(.*?)\]", ""), "([A-Z]+|[A-Z]?[a-z]+)(?=$|[A-Z]|_|\s|\[|\]|\d)") 'erase text [xyz]
         Do While m.Success
             answer = answer + CapitalizeFirst(m.Value)
             m = m.NextMatch
         Loop
-        Return Regex.Replace(answer, "\[(.*?)\]", "") 'erase text [xyz]
+        Return answer
     End Function
 
     Public Function CapitalizeFirst(ByVal str As String) As Object
@@ -267,11 +267,12 @@ Module GeneralUtilities
         Select Case e.KeyChar
             Case DecimalSeparator
                 With sender
-                    ' An empty box gets a leading 0, with the caret placed after it.
+                    ' An empty box gets a leading 0, with the caret placed after it, and the
+                    ' separator follows it.
                     If String.IsNullOrEmpty(.Text) Then
                         .Text = "0"
                         .SelectionStart = .Text.Length
-                        e.Handled = True
+                        e.Handled = False
                     Else
                         e.Handled = (.Text.IndexOf(DecimalSeparator) >= 0)
                     End If

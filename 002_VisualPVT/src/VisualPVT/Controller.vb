@@ -231,7 +231,7 @@ Namespace VisualPVT
 
         Public Function SetSelChildCorr(id As Integer, selCorrName As String) As Boolean
             If String.IsNullOrEmpty(selCorrName) Then Return False
-            Dim index As Integer = Array.IndexOf(Of Object)(GetChildCorrList(id), selCorrName)
+            Dim index As Integer = Array.IndexOf(Of Object)(If(GetChildCorrList(id), {}), selCorrName)
             If index >= 0 Then
 
                 SetSelChildCorr(id, index)

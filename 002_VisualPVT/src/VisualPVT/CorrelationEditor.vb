@@ -278,6 +278,7 @@ Public Class CorrelationEditor
         Return lines
     End Function
     Private Sub btnNew__Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNew_.Click
+        If ConfirmExit() Then Return
         ResetSource()
         LoadEditor()
     End Sub
@@ -314,7 +315,7 @@ Public Class CorrelationEditor
         SaveSource()
     End Sub
     Private Sub SaveSource()
-        ReadGrid(True)
+        If Not ReadGrid(True) Then Return
 
         ' An existing file is overwritten without asking. Otherwise a file name is requested, and
         ' cancelling the dialog leaves without compiling.
@@ -685,6 +686,7 @@ Public Class CorrelationEditor
     ''' </summary>
     Public Sub OnVarName(ByVal sender As Object, ByVal e As System.EventArgs)
         If isLocked Then Return
+        Dim wasChanged As Boolean = isChanged
 
         Dim varPVT As String = CapitalizeWords(CStr(sender.Text))
         Dim prop As PVTEnum = codeInput_.CurrentRow.Tag
@@ -721,6 +723,8 @@ Public Class CorrelationEditor
             ReadGrid(False)
             codeEdit_.Text = BuildTemplate()
         End If
+        ' Re-entering the row's own name leaves earlier changes marked.
+        If wasChanged Then SetChanged(True)
     End Sub
     Private Sub OnUnitChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         codeInput_.NotifyCurrentCellDirty(True)
@@ -758,13 +762,14 @@ Public Class CorrelationEditor
     End Sub
 
     Private Function ConfirmExit() As Boolean
-        ' Returns True to cancel closing. Yes saves and then lets the form close; No closes
-        ' without saving.
+        ' Returns True to cancel closing. Yes saves and then lets the form close, unless the save
+        ' was left unwritten; No closes without saving.
         If isChanged And checkedProps.Count > 0 Then
             Dim answer As MsgBoxResult = ShowLocalizedMessage("Do you want to save compiled code?", "Exit Confirm")
             Select Case answer
                 Case MsgBoxResult.Yes
                     SaveSource()
+                    Return isChanged
                 Case MsgBoxResult.Cancel
                     Return True
             End Select

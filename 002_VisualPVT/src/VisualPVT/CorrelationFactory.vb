@@ -14,8 +14,9 @@ Public Class CorrelationFactory
         End Get
     End Property
     Public Sub AddExcept(ByVal id As PVTEnum)
-        ' Snapshot taken before filtering so Clear can restore the unfiltered list.
-        corrsBase_ = corrs_.Clone
+        ' Snapshot taken before the first filtering so Clear can restore the unfiltered list; a
+        ' list that is already filtered is shorter and keeps the earlier snapshot.
+        If corrs_.Count >= corrsBase_.Count Then corrsBase_ = corrs_.Clone
         ' Loops over an array copy because removing from corrs_ while enumerating it directly
         ' would throw.
         For Each cor As Correlation In corrs_.ToArray

@@ -108,6 +108,7 @@ Public Class CorrelationGui
                 End If
 
             Next
+            AppDomain.Unload(newIntDomain)
         End If
 
         RefreshGUI()
@@ -731,7 +732,11 @@ Public Class CorrelationGui
 
             End If
 
+            ' The previous image is released with the file it keeps open.
+            Dim previous = corrGraph_.Image
             corrGraph_.Image = image
+            If previous IsNot Nothing Then previous.Dispose()
+            pr.Dispose()
         Catch ex As Exception
         End Try
 
@@ -807,7 +812,7 @@ Public Class CorrelationGui
                     Catch ex As Exception
                         ' A failing correlation is recorded rather than skipped, so every x in ox_
                         ' still gets a y in oy_(j) at the same index.
-                        res = "NaN"
+                        res = Double.NaN
                     End Try
                     ReDim Preserve oy_(j)(UBound(oy_(j)) + 1)
                     oy_(j)(UBound(oy_(j))) = CDbl(res)

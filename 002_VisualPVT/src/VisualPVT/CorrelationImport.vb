@@ -76,11 +76,11 @@ Public Class CorrelationImport
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub LoadFromSrc()
-        Dim sourceFolder As String = txtFolder_.Text
+        Dim sourceFolder As String = Invoke(New Func(Of String)(Function() txtFolder_.Text))
 
         If Not IO.Directory.Exists(sourceFolder) Then
             SetBeforeStartGUI()
-            GeneralUtilities.ShowError(Loc(_cannotFindFolder & sourceFolder & _cannotFindSrc, _folderNotFound))
+            Invoke(New MethodInvoker(Sub() GeneralUtilities.ShowError(Loc(_cannotFindFolder & sourceFolder & _cannotFindSrc, _folderNotFound))))
             _isDirty = False
             Exit Sub
         End If
@@ -142,9 +142,9 @@ Public Class CorrelationImport
         Next
 
         ' resort by status descending
-        resGrid_.Sort(resGrid_.Columns(1), System.ComponentModel.ListSortDirection.Descending)
+        Invoke(New MethodInvoker(Sub() resGrid_.Sort(resGrid_.Columns(1), System.ComponentModel.ListSortDirection.Descending)))
 
-        GeneralUtilities.ShowInfo(Loc(_correlationsLoaded, _success))
+        Invoke(New MethodInvoker(Sub() GeneralUtilities.ShowInfo(Loc(_correlationsLoaded, _success))))
 
         ' This records the source folder under tmpCorrDir for later runs.
         contr.CorrSrcDir(tmpCorrDir) = sourceFolder

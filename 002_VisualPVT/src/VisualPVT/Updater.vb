@@ -33,6 +33,8 @@ Public Class Updater
     Public Sub Check(ByVal allMsgOn As Boolean)
         showAllMessage = allMsgOn
         Dim t As New System.Threading.Thread(AddressOf check_)
+        ' The notes dialog is a form, which needs a single-threaded apartment.
+        t.SetApartmentState(Threading.ApartmentState.STA)
         t.Start()
     End Sub
 

@@ -108,15 +108,15 @@ Public Class Unit
 
     Public Function FromString(ByVal strData As String) As Boolean
         Dim Vals() As String = Split(strData, Delim)
-        ' Fewer than two fields gives Nothing, which is False as a Boolean. Exactly two fields
-        ' also ends in False, because Vals(2) throws inside the Try below.
+        ' Fewer than two fields gives Nothing, which is False as a Boolean. Exactly two fields give
+        ' an offset of 0.
         If Vals.Length() < 2 Then Return Nothing
 
         Dim mult, offset As Double
         Try
             ' Text becomes Double by implicit conversion, so non-numeric text throws and is
             ' caught. Fields after the third are ignored.
-            mult = Vals(1) : offset = Vals(2)
+            mult = Vals(1) : offset = If(Vals.Length > 2, Vals(2), "0")
 
         Catch exc As Exception
             Return Nothing

@@ -74,7 +74,7 @@ Namespace VisualPVTCore
 				Dim dp As Unit
 				For Each dp In U_Add
 					dp.ValMult = dp.ValMult / mult
-					dp.ValOffset = dp.ValOffset - dp.ValMult * offset
+					dp.ValOffset = dp.ValOffset - offset / dp.ValMult
 				Next
 			End If
 		End Sub

@@ -139,8 +139,8 @@ Namespace VisualPVTCore
 		''' property units conversion
 		''' </summary>
 		Public Function ConvertTo(ByVal newUnit As String) As Double
-			Dim ret As Double
-			' Any exception returns 0 and leaves the value in its old unit. The failure comes from
+			Dim ret As Double = val_
+			' Any exception returns the value unchanged, in its old unit. The failure comes from
 			' Trim or the first Convert, before anything is assigned.
 			Try
 				newUnit = newUnit.Trim()
