@@ -3,7 +3,7 @@ Imports VisualPVTCore
 ''' <summary>
 ''' gas Z-factor correlation by Dranchuk and Abu Kassem (1975)
 ''' </summary>
-Public Class ZFactorRCByDranchuk1974
+Public Class ZFactorRCByDranchukAbuKassem1975
     Inherits VisualPVTCore.GasCorrelation
 
     Public Sub New()
