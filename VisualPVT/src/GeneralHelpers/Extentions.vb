@@ -351,11 +351,11 @@ Module GeneralUtilities
     End Sub
 
     Public Function FormatBlock(ByVal text As String, ByVal indent As String) As String
-        Dim block As String = Regex.Replace(text, Localization.StringLookup.r3WcfFkyXc(21928), Space(4))
+        Dim block As String = Regex.Replace(text, Localization.StringLookup.GetString(21928), Space(4))
         ' Splits on LF only, so a CR stays at the end of CRLF lines.
         Dim lines As String() = block.Split(ControlChars.Lf)
         FormatLines(lines, indent)
-        Return String.Join(Localization.StringLookup.r3WcfFkyXc(21936), lines)
+        Return String.Join(Localization.StringLookup.GetString(21936), lines)
     End Function
 
     ''' <summary>
@@ -378,7 +378,7 @@ Module GeneralUtilities
         For i As Integer = LBound(lines) To UBound(lines)
             ' Lines shorter than minIndent are left as they are, without indent.
             If minIndent <= lines(i).Length Then
-                lines(i) = String.Format(Localization.StringLookup.r3WcfFkyXc(21942), indent, lines(i).Remove(0, minIndent))
+                lines(i) = String.Format(Localization.StringLookup.GetString(21942), indent, lines(i).Remove(0, minIndent))
             End If
         Next
     End Sub

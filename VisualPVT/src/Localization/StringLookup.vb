@@ -4,7 +4,7 @@ Namespace Localization
 ''' this build, so a lookup gives a placeholder made from its index, such as "#22344".
 ''' </summary>
 Public NotInheritable Class StringLookup
-    Public Shared Function r3WcfFkyXc(ByVal index As Integer) As String
+    Public Shared Function GetString(ByVal index As Integer) As String
         Return "#" & index
     End Function
 End Class

@@ -45,17 +45,17 @@ Partial Class UnitsEditor
         '
         Me.listUnits_.FormattingEnabled = True
         Me.listUnits_.Location = New System.Drawing.Point(12, 44)
-        Me.listUnits_.Name = StringLookup.r3WcfFkyXc(22320)
+        Me.listUnits_.Name = StringLookup.GetString(22320)
         Me.listUnits_.Size = New System.Drawing.Size(130, 251)
         Me.listUnits_.TabIndex = 0
         '
         'btnSave_
         '
         Me.btnSave_.Location = New System.Drawing.Point(303, 306)
-        Me.btnSave_.Name = StringLookup.r3WcfFkyXc(3394)
+        Me.btnSave_.Name = StringLookup.GetString(3394)
         Me.btnSave_.Size = New System.Drawing.Size(75, 23)
         Me.btnSave_.TabIndex = 7
-        Me.btnSave_.Text = StringLookup.r3WcfFkyXc(22344)
+        Me.btnSave_.Text = StringLookup.GetString(22344)
         Me.btnSave_.UseVisualStyleBackColor = True
         '
         'cboProp_
@@ -63,17 +63,17 @@ Partial Class UnitsEditor
         Me.cboProp_.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboProp_.FormattingEnabled = True
         Me.cboProp_.Location = New System.Drawing.Point(12, 12)
-        Me.cboProp_.Name = StringLookup.r3WcfFkyXc(22162)
+        Me.cboProp_.Name = StringLookup.GetString(22162)
         Me.cboProp_.Size = New System.Drawing.Size(239, 21)
         Me.cboProp_.TabIndex = 9
         '
         'btnDelete_
         '
         Me.btnDelete_.Location = New System.Drawing.Point(12, 306)
-        Me.btnDelete_.Name = StringLookup.r3WcfFkyXc(22366)
+        Me.btnDelete_.Name = StringLookup.GetString(22366)
         Me.btnDelete_.Size = New System.Drawing.Size(75, 23)
         Me.btnDelete_.TabIndex = 11
-        Me.btnDelete_.Text = StringLookup.r3WcfFkyXc(22390)
+        Me.btnDelete_.Text = StringLookup.GetString(22390)
         Me.btnDelete_.UseVisualStyleBackColor = True
         '
         'GroupBox1
@@ -85,16 +85,16 @@ Partial Class UnitsEditor
         Me.GroupBox1.Controls.Add(Me.txtName_)
         Me.GroupBox1.Controls.Add(Me.Label1)
         Me.GroupBox1.Location = New System.Drawing.Point(148, 44)
-        Me.GroupBox1.Name = StringLookup.r3WcfFkyXc(22046)
+        Me.GroupBox1.Name = StringLookup.GetString(22046)
         Me.GroupBox1.Size = New System.Drawing.Size(230, 251)
         Me.GroupBox1.TabIndex = 12
         Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = StringLookup.r3WcfFkyXc(22408)
+        Me.GroupBox1.Text = StringLookup.GetString(22408)
         '
         'txtOffset_
         '
         Me.txtOffset_.Location = New System.Drawing.Point(18, 145)
-        Me.txtOffset_.Name = StringLookup.r3WcfFkyXc(22468)
+        Me.txtOffset_.Name = StringLookup.GetString(22468)
         Me.txtOffset_.Size = New System.Drawing.Size(100, 20)
         Me.txtOffset_.TabIndex = 12
         '
@@ -102,15 +102,15 @@ Partial Class UnitsEditor
         '
         Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(18, 129)
-        Me.Label3.Name = StringLookup.r3WcfFkyXc(12474)
+        Me.Label3.Name = StringLookup.GetString(12474)
         Me.Label3.Size = New System.Drawing.Size(16, 13)
         Me.Label3.TabIndex = 11
-        Me.Label3.Text = StringLookup.r3WcfFkyXc(22492)
+        Me.Label3.Text = StringLookup.GetString(22492)
         '
         'txtMult_
         '
         Me.txtMult_.Location = New System.Drawing.Point(18, 96)
-        Me.txtMult_.Name = StringLookup.r3WcfFkyXc(22500)
+        Me.txtMult_.Name = StringLookup.GetString(22500)
         Me.txtMult_.Size = New System.Drawing.Size(100, 20)
         Me.txtMult_.TabIndex = 10
         '
@@ -118,15 +118,15 @@ Partial Class UnitsEditor
         '
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(18, 80)
-        Me.Label2.Name = StringLookup.r3WcfFkyXc(12508)
+        Me.Label2.Name = StringLookup.GetString(12508)
         Me.Label2.Size = New System.Drawing.Size(16, 13)
         Me.Label2.TabIndex = 9
-        Me.Label2.Text = StringLookup.r3WcfFkyXc(22520)
+        Me.Label2.Text = StringLookup.GetString(22520)
         '
         'txtName_
         '
         Me.txtName_.Location = New System.Drawing.Point(18, 46)
-        Me.txtName_.Name = StringLookup.r3WcfFkyXc(22528)
+        Me.txtName_.Name = StringLookup.GetString(22528)
         Me.txtName_.Size = New System.Drawing.Size(100, 20)
         Me.txtName_.TabIndex = 8
         '
@@ -134,27 +134,27 @@ Partial Class UnitsEditor
         '
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(18, 30)
-        Me.Label1.Name = StringLookup.r3WcfFkyXc(12544)
+        Me.Label1.Name = StringLookup.GetString(12544)
         Me.Label1.Size = New System.Drawing.Size(60, 13)
         Me.Label1.TabIndex = 7
-        Me.Label1.Text = StringLookup.r3WcfFkyXc(22548)
+        Me.Label1.Text = StringLookup.GetString(22548)
         '
         'btnDefault_
         '
         Me.btnDefault_.Location = New System.Drawing.Point(148, 306)
-        Me.btnDefault_.Name = StringLookup.r3WcfFkyXc(22570)
+        Me.btnDefault_.Name = StringLookup.GetString(22570)
         Me.btnDefault_.Size = New System.Drawing.Size(149, 23)
         Me.btnDefault_.TabIndex = 13
-        Me.btnDefault_.Text = StringLookup.r3WcfFkyXc(22596)
+        Me.btnDefault_.Text = StringLookup.GetString(22596)
         Me.btnDefault_.UseVisualStyleBackColor = True
         '
         'btnAdd_
         '
         Me.btnAdd_.Location = New System.Drawing.Point(303, 12)
-        Me.btnAdd_.Name = StringLookup.r3WcfFkyXc(22642)
+        Me.btnAdd_.Name = StringLookup.GetString(22642)
         Me.btnAdd_.Size = New System.Drawing.Size(75, 23)
         Me.btnAdd_.TabIndex = 14
-        Me.btnAdd_.Text = StringLookup.r3WcfFkyXc(22660)
+        Me.btnAdd_.Text = StringLookup.GetString(22660)
         Me.btnAdd_.UseVisualStyleBackColor = True
         '
         'UnitsEditor
@@ -173,9 +173,9 @@ Partial Class UnitsEditor
         Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = StringLookup.r3WcfFkyXc(22680)
+        Me.Name = StringLookup.GetString(22680)
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = StringLookup.r3WcfFkyXc(22706)
+        Me.Text = StringLookup.GetString(22706)
         Me.GroupBox1.ResumeLayout(False)
         Me.GroupBox1.PerformLayout()
         Me.ResumeLayout(False)

@@ -148,7 +148,7 @@ Public Class UnitsEditor
         _Modified = bModified
         ' A leading asterisk in the title marks unsaved changes.
         Me.Text = IIf(_Modified, ChrW(&H2A), "") & _
-                   UnitsConverter.Loc(StringLookup.r3WcfFkyXc(22706), StringLookup.r3WcfFkyXc(22760))
+                   UnitsConverter.Loc(StringLookup.GetString(22706), StringLookup.GetString(22760))
 
         btnSave_.Enabled = bModified
         Dim gbox As Boolean = listUnits_.SelectedIndex >= 0
@@ -163,7 +163,7 @@ Public Class UnitsEditor
         i = 1
         ' Tries suffixes 1, 2, 3 and so on until Add accepts the name; a new unit starts with
         ' multiplier 1 and offset 0.
-        Do Until _Units.Add(UnitsConverter.Loc(StringLookup.r3WcfFkyXc(23144), StringLookup.r3WcfFkyXc(23174)) + CStr(i), 1, 0)
+        Do Until _Units.Add(UnitsConverter.Loc(StringLookup.GetString(23144), StringLookup.GetString(23174)) + CStr(i), 1, 0)
             i += 1
         Loop
         LoadUnitList()
@@ -209,7 +209,7 @@ Public Class UnitsEditor
         Dim i As MsgBoxResult
         If _Modified = False Then Exit Sub
 
-        i = PvtHelper.ShowLocalizedMessage(StringLookup.r3WcfFkyXc(8090), StringLookup.r3WcfFkyXc(23194))
+        i = PvtHelper.ShowLocalizedMessage(StringLookup.GetString(8090), StringLookup.GetString(23194))
         ' Yes saves, No restores the default units, and any other answer keeps the dialog open.
         If i = MsgBoxResult.Yes Then
             SaveData()
