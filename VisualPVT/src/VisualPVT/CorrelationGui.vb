@@ -23,7 +23,7 @@ Public Class CorrelationGui
     Private Const POINTS_ As Integer = 10
     Private ox_() As Double = {}
     Private oy_()() As Double = {}
-    Private baseDir_ As String
+    Private dllFile_ As String
     Private fluidName_ As String
     Private warningMsg_ As String
     Private cboTable_ As ComboBox
@@ -85,11 +85,11 @@ Public Class CorrelationGui
             For Each fi As FileInfo In files
                 ' This is set before compiling so Logger can prefix each message with this file's
                 ' name.
-                baseDir_ = fi.FullName
+                dllFile_ = fi.FullName
                 ' Loading from the bytes read here means the assembly is not loaded from the dll
                 ' path itself.
                 asm = Reflection.Assembly.Load( _
-                File.ReadAllBytes(baseDir_))
+                File.ReadAllBytes(dllFile_))
                 Dim compiler As New CorrelationCompiler( _
                 fluidName, _
                 AddressOf Logger)
@@ -103,7 +103,7 @@ Public Class CorrelationGui
                             app_.CorrSrcDir( _
                                 fluidName), _
                             Path.GetFileNameWithoutExtension( _
-                                baseDir_) & ".corr"))
+                                dllFile_) & ".corr"))
 
                 End If
 
@@ -135,7 +135,7 @@ Public Class CorrelationGui
     ''' ReInit.
     ''' </summary>
     Private Sub Logger(ByVal e As String)
-        warningMsg_ &= "<LI>" & Path.GetFileName(baseDir_) & " -> " & e
+        warningMsg_ &= "<LI>" & Path.GetFileName(dllFile_) & " -> " & e
     End Sub
 
     ''' <summary>
@@ -302,7 +302,7 @@ Public Class CorrelationGui
 
             dstrow_.Cells(0).Value = fluid_.Name(pvt)
             PVTSelector(i).Value = Nothing
-            TextBoxFor(i).Value = Nothing
+            UnitCell(i).Value = Nothing
             GeneralUtilities.MarkRowReadOnly(inputGrid_.Rows(i))
             i += 1
         Next
@@ -382,7 +382,7 @@ Public Class CorrelationGui
     End Sub
 
     Private Sub Plot()
-        RenderImageCorrelations()
+        ApplyChildCorrelations()
 
         If ShowFluidPVTFromGui() Then
             ScanPVT()
@@ -453,7 +453,7 @@ Public Class CorrelationGui
 
 
         If newFluid_ Then
-            RenderImageCorrelations()
+            ApplyChildCorrelations()
             app_.SetRanges(fluid_)
         Else
             ' Only the first scan after a configuration load skips SetRanges. Every later scan
@@ -566,7 +566,7 @@ Public Class CorrelationGui
 
             GeneralUtilities.HighlightRow( _
                 inputGrid_.Rows(i))
-            Dim tvc As DataGridViewComboBoxCell = TextBoxFor(i)
+            Dim tvc As DataGridViewComboBoxCell = UnitCell(i)
 
             With fluid_.Item(pvt)
                 If Not tvc.Value Is Nothing Then
@@ -751,7 +751,7 @@ Public Class CorrelationGui
             ' releases the correlation, and every other entry is shifted down by one.
             app_.SetSelChildCorr(pvt, index - 1)
         End If
-        RenderImageCorrelations()
+        ApplyChildCorrelations()
         ShowFluidPVTFromGui()
         SetNeededValueList()
         ShowFluidPVT()
@@ -764,7 +764,7 @@ Public Class CorrelationGui
             pvt_.Magnitude = CDbl(.Value)
             ' The typed number is stored in the row's previous unit first, then converted to the
             ' unit just picked, and the converted number is shown.
-            .Value = GeneralUtilities.RoundToTenPlaces(pvt_.ConvertTo(TextBoxFor(row).Value))
+            .Value = GeneralUtilities.RoundToTenPlaces(pvt_.ConvertTo(UnitCell(row).Value))
         End With
     End Sub
 
@@ -852,7 +852,7 @@ Public Class CorrelationGui
         End If
 
         ' The configuration is saved after every evaluation.
-        LoadConfiguration()
+        SaveConfiguration()
     End Sub
 
     Private Sub SetInputValues()
@@ -882,7 +882,7 @@ Public Class CorrelationGui
     ''' This is bound to CellMouseEnter. Hovering over a cell makes it current and opens its editor.
     ''' It is skipped while an edit is uncommitted so typed text is kept.
     ''' </summary>
-    Private Sub result_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles tabGrid_.CellMouseEnter
+    Private Sub tab__CellMouseEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles tabGrid_.CellMouseEnter
         If e.RowIndex < 0 Or e.ColumnIndex < 0 Then
             Return
         End If
@@ -903,11 +903,11 @@ Public Class CorrelationGui
     ''' The grid raises this each time an editing control is shown. Handlers added here are removed
     ''' in tab__CellEndEdit, otherwise they would stack up on the reused control.
     ''' </summary>
-    Private Sub result_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles tabGrid_.EditingControlShowing
+    Private Sub tab__EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles tabGrid_.EditingControlShowing
         If TypeOf (e.Control) Is ComboBox Then
             cboTable_ = e.Control
             If tabGrid_.CurrentCell Is ComboCell() Then
-                AddHandler cboTable_.SelectedIndexChanged, AddressOf Table1_SelectedIndexChanged
+                AddHandler cboTable_.SelectedIndexChanged, AddressOf XProperty_SelectedIndexChanged
             ElseIf tabGrid_.CurrentCell Is SelectUnit() Then
                 AddHandler cboTable_.SelectedIndexChanged, AddressOf TabUnits_SelectedIndexChanged
             End If
@@ -933,7 +933,7 @@ Public Class CorrelationGui
 
     Private Sub tab__CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles tabGrid_.CellEndEdit
         If Not cboTable_ Is Nothing Then
-            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf Table1_SelectedIndexChanged
+            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf XProperty_SelectedIndexChanged
             RemoveHandler cboTable_.SelectedIndexChanged, AddressOf TabUnits_SelectedIndexChanged
             cboTable_ = Nothing
         End If
@@ -951,7 +951,7 @@ Public Class CorrelationGui
         tabGrid_.EndEdit()
     End Sub
 
-    Private Sub Table1_SelectedIndexChanged( _
+    Private Sub XProperty_SelectedIndexChanged( _
     ByVal sender As System.Object, ByVal e As System.EventArgs)
         tabGrid_.NotifyCurrentCellDirty(True)
         tabGrid_.CommitEdit(DataGridViewDataErrorContexts.Commit)
@@ -969,7 +969,7 @@ Public Class CorrelationGui
     ''' Column 0 holds names and is never edited. Only needed inputs other than the X property open
     ''' for editing.
     ''' </summary>
-    Private Sub input_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles inputGrid_.CellMouseEnter
+    Private Sub input_CellMouseEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles inputGrid_.CellMouseEnter
 
         If e.RowIndex < 0 Or _
             e.ColumnIndex < 1 Then
@@ -1005,13 +1005,13 @@ Public Class CorrelationGui
     ''' The editing-control fields are shared with tabGrid_. Column 1 is the correlation selector
     ''' and column 3 is the units combo.
     ''' </summary>
-    Private Sub input_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles inputGrid_.EditingControlShowing
+    Private Sub input_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles inputGrid_.EditingControlShowing
         If TypeOf (e.Control) Is ComboBox Then
             cboTable_ = e.Control
             If inputGrid_.CurrentCell.ColumnIndex = 1 Then
-                AddHandler cboTable_.SelectedIndexChanged, AddressOf Table_SelectedIndexChanged
+                AddHandler cboTable_.SelectedIndexChanged, AddressOf ChildCorr_SelectedIndexChanged
             ElseIf inputGrid_.CurrentCell.ColumnIndex = 3 Then
-                AddHandler cboTable_.SelectedIndexChanged, AddressOf Table2_SelectedIndexChanged
+                AddHandler cboTable_.SelectedIndexChanged, AddressOf InputUnit_SelectedIndexChanged
             End If
         ElseIf TypeOf (e.Control) Is TextBox Then
             txtTable_ = e.Control
@@ -1022,21 +1022,21 @@ Public Class CorrelationGui
         With inputGrid_
             Dim r As Integer = .CurrentCell.RowIndex
             If .CurrentCell Is PVTSelector(r) Or _
-                .CurrentCell Is TextBoxFor(r) Then
+                .CurrentCell Is UnitCell(r) Then
 
                 .CommitEdit(DataGridViewDataErrorContexts.Commit)
             End If
         End With
     End Sub
     ''' <summary>
-    ''' Removes the handlers added in input_CellBeginEdit so they do not stack on the reused editing
+    ''' Removes the handlers added in input_EditingControlShowing so they do not stack on the reused editing
     ''' control.
     ''' </summary>
     Private Sub input_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles inputGrid_.CellEndEdit
         If Not cboTable_ Is Nothing Then
-            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf Table_SelectedIndexChanged
+            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf ChildCorr_SelectedIndexChanged
 
-            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf Table2_SelectedIndexChanged
+            RemoveHandler cboTable_.SelectedIndexChanged, AddressOf InputUnit_SelectedIndexChanged
             cboTable_ = Nothing
         End If
 
@@ -1050,7 +1050,7 @@ Public Class CorrelationGui
         inputGrid_.EndEdit()
     End Sub
 
-    Private Sub Table_SelectedIndexChanged( _
+    Private Sub ChildCorr_SelectedIndexChanged( _
 ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         inputGrid_.NotifyCurrentCellDirty( _
@@ -1065,7 +1065,7 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
            True)
 
     End Sub
-    Private Sub Table2_SelectedIndexChanged( _
+    Private Sub InputUnit_SelectedIndexChanged( _
     ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         inputGrid_.NotifyCurrentCellDirty( _
@@ -1103,17 +1103,17 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
     Private Function ValueCell(ByVal j As Integer) As System.Windows.Forms.DataGridViewCell
         Return Me.inputGrid_.Rows(j).Cells(2)
     End Function
-    Private Function TextBoxFor(ByVal j As Integer) As System.Windows.Forms.DataGridViewComboBoxCell
+    Private Function UnitCell(ByVal j As Integer) As System.Windows.Forms.DataGridViewComboBoxCell
         Return Me.inputGrid_.Rows(j).Cells(3)
     End Function
     ' Shows the chart coordinates under the mouse
     Private Function chart_MouseMove(ByVal sender As ZedGraph.ZedGraphControl, ByVal e As System.Windows.Forms.MouseEventArgs) As Boolean Handles chart_.MouseMoveEvent
         Dim gp As ZedGraph.GraphPane = Nothing
         Dim ValuePlot_X As Double, ValuePlot_Y As Double
-        Dim pointGetFec As New PointF(e.X, e.Y)
-        gp = sender.MasterPane.FindChartRect(pointGetFec)
+        Dim point As New PointF(e.X, e.Y)
+        gp = sender.MasterPane.FindChartRect(point)
         If Not gp Is Nothing Then
-            gp.ReverseTransform(pointGetFec, _
+            gp.ReverseTransform(point, _
                  ValuePlot_X, ValuePlot_Y)
             toolTip_.SetToolTip(Me.chart_, "(" & _
                ValuePlot_X.ToString("f2") & "," & _
@@ -1149,16 +1149,16 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
     ''' This writes the configuration. ClearConfig removes every key, so the global entries are read
     ''' first and restored afterwards.
     ''' </summary>
-    Private Sub LoadConfiguration()
-        Dim lastBaseDir As Integer = _
+    Private Sub SaveConfiguration()
+        Dim lastTabIndex As Integer = _
             app_.GetConfig(Config.LastTabViewIndex)
-        Dim lastrvpath As String = _
+        Dim oilDir As String = _
              app_.CorrSrcDir(OilFluid)
-        Dim lastrv2path As String = _
+        Dim gasDir As String = _
              app_.CorrSrcDir(GasFluid)
-        Dim lastgnpath As String = _
+        Dim waterDir As String = _
              app_.CorrSrcDir(WaterFluid)
-        Dim lastser2path As String = _
+        Dim pipeDir As String = _
              app_.CorrSrcDir(PipeFluid)
         Dim language As String = app_.GetConfig(Config.Language)
 
@@ -1166,18 +1166,18 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         app_.SetConfig( _
                 Config.LastTabViewIndex, _
-                lastBaseDir)
+                lastTabIndex)
         app_.SetConfig(Config.Language, language)
 
 
         app_.CorrSrcDir(OilFluid) = _
-            lastrvpath
+            oilDir
         app_.CorrSrcDir(GasFluid) = _
-             lastrv2path
+             gasDir
         app_.CorrSrcDir(WaterFluid) = _
-            lastgnpath
+            waterDir
         app_.CorrSrcDir(PipeFluid) = _
-            lastser2path
+            pipeDir
         Dim un As Units
         For Each un In app_.UnitsAll
             app_.SetConfig(un.Name, un.ToString)
@@ -1294,15 +1294,15 @@ ByVal sender As System.Object, ByVal e As System.EventArgs)
     ''' <summary>
     ''' Applies each row's correlation choice to app_. Grid row i belongs to srcPVT_(i).
     ''' </summary>
-    Private Sub RenderImageCorrelations()
+    Private Sub ApplyChildCorrelations()
         For i As Integer = srcPVT_.Count - 1 To 0 Step -1
-            Dim continent As PVTEnum = srcPVT_(i)
-            If continent <> selPvt_ And Not app_.GetRootFactory(continent) Is Nothing Then
+            Dim pvt As PVTEnum = srcPVT_(i)
+            If pvt <> selPvt_ And Not app_.GetRootFactory(pvt) Is Nothing Then
 
                 Dim corrName As String = PVTSelector(i).Value
 
                 app_.SetSelChildCorr( _
-                    continent, _
+                    pvt, _
                     corrName)
             End If
         Next
