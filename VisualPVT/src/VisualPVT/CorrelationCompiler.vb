@@ -3,12 +3,12 @@ Imports System.CodeDom.Compiler
 
 Namespace VisualPVT
 Public Class CorrelationCompiler
-    Const BASECLASS = "VisualPVTCore"
+    Const BASE_NAMESPACE = "VisualPVTCore"
 
     Dim Import_ As ArrayList 'от програмата
 
 
-    Private YourCodeProvider As CodeDomProvider
+    Private codeProvider_ As CodeDomProvider
 
 
     Public params_ As CompilerParameters
@@ -29,7 +29,7 @@ Public Class CorrelationCompiler
     Public Sub New(ByVal fluidName As String, ByVal logger As Logger)
         Name_ = fluidName
         logErr_ = logger
-        YourCodeProvider = New Microsoft.VisualBasic.VBCodeProvider
+        codeProvider_ = New Microsoft.VisualBasic.VBCodeProvider
         params_ = New CompilerParameters
         params_.ReferencedAssemblies.Add("System.dll")
         params_.ReferencedAssemblies.Add("Microsoft.VisualBasic.dll")
@@ -71,19 +71,19 @@ Public Class CorrelationCompiler
         If Not String.IsNullOrEmpty(dllFileName) Then
             params_.OutputAssembly = dllFileName
         End If
-        Dim eb As New ArrayList
+        Dim lines As New ArrayList
         Dim i As Integer = 0
         ' Each entry adds exactly one line ahead of the source, and i counts them for the error
         ' line offsets.
         For Each ss As String In Import_
-            eb.Add("Imports " & ss)
+            lines.Add("Imports " & ss)
             i += 1
         Next
-        eb.Add(src)
-        Dim show As String = String.Join(vbCrLf, DirectCast(eb.ToArray(GetType(String)), String()))
+        lines.Add(src)
+        Dim source As String = String.Join(vbCrLf, DirectCast(lines.ToArray(GetType(String)), String()))
 
 
-        Dim r As CompilerResults = YourCodeProvider.CompileAssemblyFromSource(params_, New String() {show})
+        Dim r As CompilerResults = codeProvider_.CompileAssemblyFromSource(params_, New String() {source})
         For Each e As CompilerError In r.Errors
             Dim ln = e.Line - i - IIf(e.Line <= Me.BeforeEvalLine_, 0, Me.BeforeEvalLine_)
 
@@ -99,33 +99,33 @@ Public Class CorrelationCompiler
 
     Public Function CompileFromAssembly(ByVal asm As Reflection.Assembly) As Correlation
         ' A Name_ of "oil" gives "OilCorrelation".
-        Dim bs As String = GeneralHelpers.GeneralUtilities.CapitalizeFirst(Name_) & "Correlation"
-        Dim classNameF = ""
+        Dim baseClass As String = GeneralHelpers.GeneralUtilities.CapitalizeFirst(Name_) & "Correlation"
+        Dim className = ""
         For Each t As Type In asm.GetTypes()
-            ' Matches the base type's full name, as VisualPVTCore.<bs>; only the first matching
-            ' type is used.
-            If t.BaseType.ToString = String.Format("{0}.{1}", BASECLASS, bs) Then
-                classNameF = t.ToString
+            ' Matches the base type's full name, as VisualPVTCore.<baseClass>; only the first
+            ' matching type is used.
+            If t.BaseType.ToString = String.Format("{0}.{1}", BASE_NAMESPACE, baseClass) Then
+                className = t.ToString
                 Exit For
             End If
         Next
-        If String.IsNullOrEmpty(classNameF) Then
-            logErr_(UnitsConverter.Loc("No one correlation class was found in the source code. Please write one using the base class:", "В изходния код не е намерен клас на корелация. Моля, напишете такъв с базов клас:") + bs)
+        If String.IsNullOrEmpty(className) Then
+            logErr_(UnitsConverter.Loc("No one correlation class was found in the source code. Please write one using the base class:", "В изходния код не е намерен клас на корелация. Моля, напишете такъв с базов клас:") + baseClass)
             Return Nothing
         Else
-            Dim c4 As Correlation = Nothing
+            Dim corr As Correlation = Nothing
 
             Try
-                c4 = asm.CreateInstance(classNameF)
-                If c4 Is Nothing Then
-                    logErr_(UnitsConverter.Loc("Failed to create instance of the class '" & classNameF & "'", "Не можа да се създаде обект от клас '" & classNameF & "'"))
+                corr = asm.CreateInstance(className)
+                If corr Is Nothing Then
+                    logErr_(UnitsConverter.Loc("Failed to create instance of the class '" & className & "'", "Не можа да се създаде обект от клас '" & className & "'"))
                     Return Nothing
                 End If
             Catch ex As Exception
-                ' The message is logged and Nothing is returned, because c4 is still unset.
+                ' The message is logged and Nothing is returned, because corr is still unset.
                 logErr_(ex.Message)
             End Try
-            Return c4
+            Return corr
         End If
     End Function
 

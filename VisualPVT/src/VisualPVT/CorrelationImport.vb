@@ -20,8 +20,8 @@ Public Class CorrelationImport
     Private currentProgress As Integer
     ' folder with correlations has changed
     Private _isDirty As Boolean
-    ' last opened directory
-    Private tmpCorrDir As String
+    ' fluid whose correlations are imported
+    Private fluidName As String
 
     Private Const _source As String = "*.corr"
     Private Const _cannotFindFolder As String = "Cannot find the folder '"
@@ -31,13 +31,13 @@ Public Class CorrelationImport
     Private Const _success As String = "Success"
     Private Const _run As String = "Run"
 
-    Public Sub New(ByVal cntr As Controller, ByVal _tmpCorrDir As String)
+    Public Sub New(ByVal cntr As Controller, ByVal fluidName As String)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
         contr = cntr
-        tmpCorrDir = _tmpCorrDir
+        Me.fluidName = fluidName
     End Sub
 
     ''' <summary>
@@ -96,7 +96,7 @@ Public Class CorrelationImport
         Dim sourceDir As New IO.DirectoryInfo(sourceFolder)
 
         Dim resultFiles() As IO.FileInfo = sourceDir.GetFiles(_source)
-        Dim compiler As New CorrelationCompiler(tmpCorrDir, AddressOf LogErr)
+        Dim compiler As New CorrelationCompiler(fluidName, AddressOf LogErr)
 
         ' set count files in groupBox
         SetGroupBoxText(resultFiles.Count)
@@ -146,8 +146,8 @@ Public Class CorrelationImport
 
         Invoke(New MethodInvoker(Sub() GeneralUtilities.ShowInfo(Loc(_correlationsLoaded, _success))))
 
-        ' This records the source folder under tmpCorrDir for later runs.
-        contr.CorrSrcDir(tmpCorrDir) = sourceFolder
+        ' This records the source folder as the fluid's for later runs.
+        contr.CorrSrcDir(fluidName) = sourceFolder
 
         SetBeforeStartGUI()
     End Sub
@@ -229,13 +229,13 @@ Public Class CorrelationImport
         Me.Close()
     End Sub
 
-    Private Sub Export_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub CorrelationImport_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             Me.Close()
         End If
     End Sub
 
-    Private Sub Export_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub CorrelationImport_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If IsRunning() Then
             e.Cancel = True
         End If
