@@ -5,11 +5,10 @@ Public Class UnitsBook
     Private mainController As Controller
     Private uSelected As VisualPVTCore.Units
     ''' <summary>
-    ''' Holds the name of the previously chosen unit, not an index, so a unit switch converts from
-    ''' the old unit to the new one.
+    ''' The previously chosen unit, so a unit switch converts from the old unit to the new one.
     ''' </summary>
-    Private preFromSelectedIndex As String
-    Private preToSelectedIndex As String
+    Private preFromUnit As String
+    Private preToUnit As String
     Private doingInternal As Boolean
 
     Public Sub New(ByVal controller As Controller)
@@ -29,9 +28,9 @@ Public Class UnitsBook
     Private Sub OnSelected()
         GeneralUtilities.BindComboBox(cboFrom_, uSelected.ToArray, Nothing)
         ' Read after binding, so the first switch converts from the unit the list shows.
-        preFromSelectedIndex = cboFrom_.Text
+        preFromUnit = cboFrom_.Text
         GeneralUtilities.BindComboBox(cboTo_, uSelected.ToArray, Nothing)
-        preToSelectedIndex = cboTo_.Text
+        preToUnit = cboTo_.Text
 
         ' The flag keeps the cleared, empty text from being converted.
         doingInternal = True
@@ -72,19 +71,19 @@ Public Class UnitsBook
         ' still recorded below.
         If IsNumeric(txtFrom_.Text) Then
             doingInternal = True
-            txtFrom_.Text = uSelected.Convert(preFromSelectedIndex, cboFrom_.Text, CDbl(txtFrom_.Text))
+            txtFrom_.Text = uSelected.Convert(preFromUnit, cboFrom_.Text, CDbl(txtFrom_.Text))
             doingInternal = False
         End If
-        preFromSelectedIndex = cboFrom_.Text
+        preFromUnit = cboFrom_.Text
     End Sub
 
     Private Sub cboTo__SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboTo_.SelectedIndexChanged
         If IsNumeric(txtTo_.Text) Then
             doingInternal = True
-            txtTo_.Text = uSelected.Convert(preToSelectedIndex, cboTo_.Text, CDbl(txtTo_.Text))
+            txtTo_.Text = uSelected.Convert(preToUnit, cboTo_.Text, CDbl(txtTo_.Text))
             doingInternal = False
         End If
-        preToSelectedIndex = cboTo_.Text
+        preToUnit = cboTo_.Text
     End Sub
 
     Private Sub btnEditor__Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditor_.Click

@@ -98,13 +98,13 @@ Public Class UnitsEditor
         End If
     End Sub
 
-    Private Function CanChangeUnit(ByVal sNameNew As String) As Boolean
+    Private Function CanChangeUnit(ByVal sName As String) As Boolean
         'Verify that old unit are being used before rename/delete
-        Dim i As Correlation, s As String
+        Dim corr As Correlation, s As String
         ' Warns about, and stops at, the first correlation that depends on the given name.
-        For Each i In _Controller.GetAllCorrelations
-            If i.DependsOn(sNameNew) Then
-                s = String.Format("You cannot change units until correlation ""{0}"" has been deleted", i.Name)
+        For Each corr In _Controller.GetAllCorrelations
+            If corr.DependsOn(sName) Then
+                s = String.Format("You cannot change units until correlation ""{0}"" has been deleted", corr.Name)
                 GeneralUtilities.ShowWarning(s)
                 Return False
             End If
@@ -206,14 +206,14 @@ Public Class UnitsEditor
     End Sub
 
     Private Sub UnitsEditor_FormClosing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.FormClosing
-        Dim i As MsgBoxResult
+        Dim answer As MsgBoxResult
         If _Modified = False Then Exit Sub
 
-        i = PvtHelper.ShowLocalizedMessage(StringLookup.GetString(8090), StringLookup.GetString(23194))
+        answer = PvtHelper.ShowLocalizedMessage(StringLookup.GetString(8090), StringLookup.GetString(23194))
         ' Yes saves, No restores the default units, and any other answer keeps the dialog open.
-        If i = MsgBoxResult.Yes Then
+        If answer = MsgBoxResult.Yes Then
             SaveData()
-        ElseIf i = MsgBoxResult.No Then
+        ElseIf answer = MsgBoxResult.No Then
             UnitsConverter.RestoreDefaultUnits()
         Else
             e.Cancel = True

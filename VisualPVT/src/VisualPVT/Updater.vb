@@ -9,10 +9,10 @@ Namespace VisualPVT
 ''' </summary>
 Public Class Updater
 
-    Const CstrCnn As String = "Server=www.update-server.example;Database=<database>;Uid=<db-user>;Pwd=<db-password>;"
+    Const DefaultConnection As String = "Server=www.update-server.example;Database=<database>;Uid=<db-user>;Pwd=<db-password>;"
 
     Private Connection As MySqlConnection
-    Private commondObj As MySqlCommand = New MySqlCommand
+    Private command As MySqlCommand = New MySqlCommand
 
     Private showAllMessage As Boolean
 
@@ -22,9 +22,9 @@ Public Class Updater
     ''' </summary>
     Public Sub Connect()
         Dim setting = System.Configuration.ConfigurationManager.ConnectionStrings("Updater")
-        Connection = New MySqlConnection(If(setting Is Nothing, CstrCnn, setting.ConnectionString))
+        Connection = New MySqlConnection(If(setting Is Nothing, DefaultConnection, setting.ConnectionString))
         Connection.Open()
-        commondObj.Connection = Connection
+        command.Connection = Connection
     End Sub
 
     ''' <summary>
@@ -47,8 +47,8 @@ Public Class Updater
             End If
             ' The newest release is the row with the highest ID. Column 2 is its version and
             ' column 3 its notes.
-            commondObj.CommandText = "SELECT * FROM `records` WHERE ID = (SELECT MAX(ID)FROM `records`)"
-            Dim dataReader As MySqlDataReader = commondObj.ExecuteReader
+            command.CommandText = "SELECT * FROM `records` WHERE ID = (SELECT MAX(ID)FROM `records`)"
+            Dim dataReader As MySqlDataReader = command.ExecuteReader
             Dim dataLine As String = ""
             Dim verString As String = ""
             Try
@@ -87,12 +87,12 @@ Public Class Updater
 
     Private Sub IncreaseCounter()
         Try
-            commondObj.CommandText = "UPDATE records " _
+            command.CommandText = "UPDATE records " _
                                      + "SET Count=Count+1 WHERE Version=@version"
             ' The command object is reused, so earlier parameters are cleared first.
-            commondObj.Parameters.Clear()
-            commondObj.Parameters.AddWithValue("@version", My.Application.Info.Version.ToString)
-            commondObj.ExecuteNonQuery()
+            command.Parameters.Clear()
+            command.Parameters.AddWithValue("@version", My.Application.Info.Version.ToString)
+            command.ExecuteNonQuery()
         Catch ex As Exception
         End Try
     End Sub
