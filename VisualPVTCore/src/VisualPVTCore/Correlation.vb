@@ -87,14 +87,14 @@ Public Class Correlation
     ''' <summary>
     ''' The working fluid holds every input in this correlation's own units and bounds.
     ''' </summary>
-    Private f As New Fluids
+    Private workFluid_ As New Fluids
     Protected fname_ As String
 
     Public Sub New(Optional ByVal id As PVTEnum = PVTEnum.pvtPoint, Optional ByVal name As String = "", _
                    Optional ByVal unit$ = "")
         propID_ = id : name_ = name
         ' Sets the unit in which this correlation produces its output property.
-        f.Item(id).ConvertTo(unit)
+        workFluid_.Item(id).ConvertTo(unit)
     End Sub
 
     Public Property FileName$()
@@ -113,7 +113,7 @@ Public Class Correlation
                         Optional ByVal sup As Double = Nothing, Optional ByVal unit$ = "")
         ' Each call appends, so declaring an id twice lists it twice and Eval converts it twice.
         inputs_.Add(id)
-        Dim v As Value = f.Item(id) : v.ConvertTo(unit) : v.Inf = inf : v.Sup = sup : v = Nothing
+        Dim v As Value = workFluid_.Item(id) : v.ConvertTo(unit) : v.Inf = inf : v.Sup = sup : v = Nothing
     End Sub
 
     Protected Sub Input(ByVal id As PVTEnum, ByVal unit$, Optional ByVal inf As Double = Nothing, _
@@ -125,7 +125,7 @@ Public Class Correlation
         Get
             ' Returns the working fluid itself, so a caller's changes alter the units and bounds
             ' this correlation uses.
-            Return f
+            Return workFluid_
         End Get
     End Property
 
@@ -139,7 +139,7 @@ Public Class Correlation
         For Each id As PVTEnum In inputs_
             ' When nothing matches, including when there are no inputs, the function ends without
             ' Return and gives False.
-            If (f.Item(id).UnitCurr = unitName) Then Return True
+            If (workFluid_.Item(id).UnitCurr = unitName) Then Return True
         Next
     End Function
 
@@ -190,10 +190,10 @@ Public Class Correlation
             With fluid.Item(id)
                 ' The caller's fluid takes on the units and bounds of this correlation, for inputs
                 ' and output alike.
-                .ConvertTo(f.Item(id).UnitCurr) : .Inf = f.Item(id).Inf : .Sup = f.Item(id).Sup
+                .ConvertTo(workFluid_.Item(id).UnitCurr) : .Inf = workFluid_.Item(id).Inf : .Sup = workFluid_.Item(id).Sup
             End With
         Next
-        fluid.Item(PropID).ConvertTo(f.Item(PropID).UnitCurr)
+        fluid.Item(PropID).ConvertTo(workFluid_.Item(PropID).UnitCurr)
     End Sub
 
     ''' <summary>
@@ -201,10 +201,9 @@ Public Class Correlation
     ''' </summary>
     Public Overridable Function Eval(ByRef f As Fluids) As Double
 
-        ' The parameter f shadows the field, so Me.f is the working fluid.
         For Each id As PVTEnum In inputs_
             Dim inp As Value = f.Item(id)
-            With Me.f.Item(id)
+            With workFluid_.Item(id)
                 ' The caller's magnitude is converted from its own unit into this correlation's
                 ' unit.
                 .Magnitude = .Units.Convert(inp.UnitCurr, .UnitCurr, inp.Magnitude)
@@ -212,11 +211,11 @@ Public Class Correlation
             End With
         Next
 
-        Dim res As Double = DoEvaluate(Me.f)
+        Dim res As Double = DoEvaluate(workFluid_)
         With f.Item(propID_)
             ' The caller's output value receives the result in the caller's unit, but the returned
             ' res stays in this correlation's unit.
-            .Magnitude = .Units.Convert(Me.f.Item(propID_).UnitCurr, .UnitCurr, res)
+            .Magnitude = .Units.Convert(workFluid_.Item(propID_).UnitCurr, .UnitCurr, res)
         End With
 
         Return res

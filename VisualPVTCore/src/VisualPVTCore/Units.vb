@@ -33,7 +33,7 @@ Namespace VisualPVTCore
 			If (Not Find(name) Is Nothing) Then
 				Return False
 			End If
-			U_Add.Add(unitProperty)
+			unitList_.Add(unitProperty)
 			Return True
 		End Function
 
@@ -44,7 +44,7 @@ Namespace VisualPVTCore
 		Public Function Find(ByVal name As String) As Unit
 			name = name.Trim
 			Dim unitProperty As Unit
-			For Each unitProperty In U_Add
+			For Each unitProperty In unitList_
 				If (unitProperty.Name = name) Then
 					Return unitProperty
 				End If
@@ -59,9 +59,9 @@ Namespace VisualPVTCore
 		Public Sub Remove(ByVal at As Integer)
 			Dim p As Unit = Me.Item(at)
 			If (p IsNot UnitBase) Then
-				U_Add.RemoveAt(at)
+				unitList_.RemoveAt(at)
 			Else
-				U_Add.RemoveAt(at)
+				unitList_.RemoveAt(at)
 				' The group is now empty, so there is nothing to rescale.
 				If (UnitBase Is Nothing) Then
 					Return
@@ -72,7 +72,7 @@ Namespace VisualPVTCore
 				Dim offset As Double = UnitBase.ValOffset
 
 				Dim dp As Unit
-				For Each dp In U_Add
+				For Each dp In unitList_
 					dp.ValMult = dp.ValMult / mult
 					dp.ValOffset = dp.ValOffset - offset / dp.ValMult
 				Next
@@ -86,8 +86,8 @@ Namespace VisualPVTCore
 			Get
 				' Nothing for an empty group.
 				Dim u As Unit = Nothing
-				If (U_Add.Count > 0) Then
-					u = CType(U_Add(0), Unit)
+				If (unitList_.Count > 0) Then
+					u = CType(unitList_(0), Unit)
 				End If
 				Return u
 			End Get
@@ -98,14 +98,14 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Sub Clear()
 			Name_ = ""
-			U_Add.Clear()
+			unitList_.Clear()
 		End Sub
 		''' <summary>
 		''' properties access
 		''' </summary>
 		Default Public ReadOnly Property Item(ByVal at As Integer) As Unit
 			Get
-				Dim obj As Unit = CType(U_Add(at), Unit)
+				Dim obj As Unit = CType(unitList_(at), Unit)
 				Return obj
 			End Get
 		End Property
@@ -115,7 +115,7 @@ Namespace VisualPVTCore
 		'''</summary>
 		Public ReadOnly Property Count() As Integer
 			Get
-				Dim c As Integer = U_Add.Count
+				Dim c As Integer = unitList_.Count
 				Return c
 			End Get
 		End Property
@@ -125,10 +125,10 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Sub CopyTo(ByVal dst As Units)
 			With dst
-				.U_Add.Clear()
+				.unitList_.Clear()
 				Dim unitProperty As Unit
-				For Each unitProperty In U_Add
-					.U_Add.Add(unitProperty.Clone)
+				For Each unitProperty In unitList_
+					.unitList_.Add(unitProperty.Clone)
 				Next
 				.Name = Name_
 			End With
@@ -153,7 +153,7 @@ Namespace VisualPVTCore
 		Public Function ToString() As String
 			Dim s As String = Name_ & sSeparator_
 			Dim u As Unit
-			For Each u In U_Add
+			For Each u In unitList_
 				s = s & u.ToString & sSeparator_
 			Next
 			Return s
@@ -181,7 +181,7 @@ Namespace VisualPVTCore
 					If (Not Find(u.Name) Is Nothing) Then
 						u.CopyTo(Find(u.Name))
 					Else
-						U_Add.Add(u)
+						unitList_.Add(u)
 					End If
 				End If
 			Next
@@ -193,7 +193,7 @@ Namespace VisualPVTCore
 		Public Function ToArray() As Object()
 			Dim u As Unit
 			Dim list As New ArrayList
-			For Each u In U_Add
+			For Each u In unitList_
 				list.Add(u.Name)
 			Next
 			Return list.ToArray
@@ -221,7 +221,7 @@ Namespace VisualPVTCore
 			Return ret
 		End Function
 		Private Name_ As String						'units group name
-		Private U_Add As ArrayList = New ArrayList	'units collection
+		Private unitList_ As ArrayList = New ArrayList	'units collection
 	End Class
 
 End Namespace
