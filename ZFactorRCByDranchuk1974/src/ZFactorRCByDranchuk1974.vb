@@ -53,7 +53,6 @@ Public Class ZFactorRCByDranchuk1974
                                               f_rhoR(z) ^ 2 * _
                                               Math.Exp(-A8 * f_rhoR(z) ^ 2))
 
-        Dim Zval As Double = Solve(f_Z, 0.0001, 2, 0.0001, 100)
-        Return Zval
+        Return Solve(f_Z, 0.0001, 2, 0.0001, 100)
     End Function
 End Class

@@ -41,8 +41,6 @@ Public Class ZFactorRCByHallYarborough1973
 
         ' Y(1) is the z where Y reaches 1; below it (1 - Y)^3 changes sign, so the bracket starts
         ' just above it.
-        Dim result = NonlinearSolvers.Solve(fn, Y(1) + 0.0001, 2, 0.0001, 100)
-
-        Return result
+        Return NonlinearSolvers.Solve(fn, Y(1) + 0.0001, 2, 0.0001, 100)
     End Function
 End Class

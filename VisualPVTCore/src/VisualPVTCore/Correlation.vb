@@ -113,7 +113,7 @@ Public Class Correlation
                         Optional ByVal sup As Double = Nothing, Optional ByVal unit$ = "")
         ' Each call appends, so declaring an id twice lists it twice and Eval converts it twice.
         inputs_.Add(id)
-        Dim v As Value = workFluid_.Item(id) : v.ConvertTo(unit) : v.Inf = inf : v.Sup = sup : v = Nothing
+        Dim v As Value = workFluid_.Item(id) : v.ConvertTo(unit) : v.Inf = inf : v.Sup = sup
     End Sub
 
     Protected Sub Input(ByVal id As PVTEnum, ByVal unit$, Optional ByVal inf As Double = Nothing, _

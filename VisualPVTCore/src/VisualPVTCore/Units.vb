@@ -105,8 +105,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Default Public ReadOnly Property Item(ByVal at As Integer) As Unit
 			Get
-				Dim obj As Unit = CType(unitList_(at), Unit)
-				Return obj
+				Return CType(unitList_(at), Unit)
 			End Get
 		End Property
 
@@ -115,8 +114,7 @@ Namespace VisualPVTCore
 		'''</summary>
 		Public ReadOnly Property Count() As Integer
 			Get
-				Dim c As Integer = unitList_.Count
-				Return c
+				Return unitList_.Count
 			End Get
 		End Property
 
@@ -138,9 +136,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property Name() As String
 			Get
-				Dim s As String
-				s = Name_
-				Return s
+				Return Name_
 			End Get
 			Set(ByVal Value As String)
 				Name_ = Value.Trim

@@ -14,7 +14,7 @@ Namespace VisualPVTCore
 		''' Index into the pair passed to Loc: 0 picks the first (Russian) text, 1 the second
 		''' (English), or the other one where that is empty. Any other value makes Loc throw.
 		''' </summary>
-		Public lng_ As Integer = 1
+		Public lng_ As Integer = Language.English
 		Public unitsPres_ As Units = New Units
 		Public unitsTemp_ As Units = New Units
 		Public unitsDens_ As Units = New Units
@@ -246,8 +246,7 @@ Namespace VisualPVTCore
 		Public Function API(ByVal val As Double) As Double
 			' Relative density in, API gravity out. Example: 1.0 gives 10, and 0.876 gives about
 			' 30. Zero gives Infinity.
-			Dim ret As Double = 141.5 / val - 131.5
-			Return ret
+			Return 141.5 / val - 131.5
 		End Function
 	End Module
 End Namespace

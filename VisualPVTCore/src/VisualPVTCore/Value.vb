@@ -44,8 +44,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public ReadOnly Property IsDimless() As Boolean
 			Get
-				Dim ret As Boolean = (Units_.Count < 1)
-				Return ret
+				Return (Units_.Count < 1)
 			End Get
 		End Property
 
@@ -92,8 +91,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property Inf() As Double
 			Get
-				Dim v As Double = inf_
-				Return v
+				Return inf_
 			End Get
 			Set(ByVal Value As Double)
 				inf_ = Value
@@ -104,8 +102,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property Sup() As Double
 			Get
-				Dim v As Double = sup_
-				Return v
+				Return sup_
 			End Get
 			Set(ByVal Value As Double)
 				sup_ = Value
@@ -162,8 +159,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property Name() As String
 			Get
-				Dim s As String = Name_
-				Return s
+				Return Name_
 			End Get
 			Set(ByVal Value As String)
 				Name_ = Value
@@ -215,8 +211,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property Magnitude() As Double
 			Get
-				Dim v As Double = Me.val_
-				Return v
+				Return Me.val_
 			End Get
 			Set(ByVal Value As Double)
 				' Only the magnitude marks the value dirty. Setting Inf or Sup does not.
@@ -239,8 +234,7 @@ Namespace VisualPVTCore
 		''' </summary>
 		Public Property IsTabulated() As Boolean
 			Get
-				Dim v As Boolean = Me.tabled_
-				Return v
+				Return Me.tabled_
 			End Get
 			Set(ByVal Value As Boolean)
 				tabled_ = Value
