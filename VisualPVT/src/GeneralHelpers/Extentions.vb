@@ -29,9 +29,7 @@ Module GeneralUtilities
     ''' o must not be Nothing, since ToString is called on it directly.
     ''' </summary>
     Public Function ToText(ByVal o As Object) As String
-        Dim s As String
-        s = o.ToString()
-        Return s
+        Return o.ToString()
     End Function
 
     ''' <summary>
@@ -290,7 +288,6 @@ Module GeneralUtilities
         If Not myCodeProvider.IsValidIdentifier(sender.Text + e.KeyChar) Then
             e.Handled = True
         End If
-        myCodeProvider = Nothing
     End Sub
 
     ''' <summary>

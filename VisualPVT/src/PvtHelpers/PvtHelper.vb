@@ -12,28 +12,25 @@ Namespace PvtHelpers
         Public Const PipeFluid As String = "Pipe"
         Public Const DefaultLimit As Integer = 100
         Public Function ShowLocalizedMessage(ByVal e As Object, ByVal f As Object) As MsgBoxResult
-            Dim res As MsgBoxResult
-            res = MsgBox(VisualPVTCore.UnitsConverter.Loc(e, f), _
+            Return MsgBox(VisualPVTCore.UnitsConverter.Loc(e, f), _
                 MsgBoxStyle.YesNoCancel)
-            Return res
         End Function
 
         Public Function LocalizeUnit(ByVal e As String) As Object
             If UnitsConverter.lng_ = Language.English Then Return e
-            Dim f = e
-            If f = Str(204) Then
+            If e = Str(204) Then
                 Return Str(207)
 
             End If
-            If f = Str(208) Then
+            If e = Str(208) Then
                 Return Str(211)
 
             End If
-            If f = Str(212) Then
+            If e = Str(212) Then
                 Return Str(215)
 
             End If
-            If f = Str(216) Then
+            If e = Str(216) Then
                 Return Str(219)
 
             End If
@@ -76,7 +73,7 @@ Namespace PvtHelpers
 
             g = e.ToString
             i = InStr(g, VisualPVTCore.EnumPrefix)
-            If i = 1 Then g = g.Remove(0, 3)
+            If i = 1 Then g = g.Remove(0, VisualPVTCore.EnumPrefix.Length)
             If g.Length <= 3 Then
                 f = g
             Else

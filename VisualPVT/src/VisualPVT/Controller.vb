@@ -60,7 +60,6 @@ Namespace VisualPVT
             conf.AppSettings.Settings.Clear()
             ' Saved in full: Mono writes no cleared collection back in the default Modified mode.
             conf.Save(System.Configuration.ConfigurationSaveMode.Full)
-            conf = Nothing
         End Sub
 
         ''' --------------------------------------------------------------------
@@ -96,10 +95,8 @@ Namespace VisualPVT
             Else
                 settings.Add(key, val)
             End If
-            settings = Nothing
 
             conf.Save()
-            conf = Nothing
         End Sub
 
         ''' --------------------------------------------------------------------
@@ -208,8 +205,7 @@ Namespace VisualPVT
         End Sub
         Public ReadOnly Property SelRootCorrIndexes As Object()
             Get
-                Dim result() As Object = selRootIndexes.ToArray
-                Return result
+                Return selRootIndexes.ToArray
             End Get
         End Property
 
@@ -248,8 +244,7 @@ Namespace VisualPVT
         ''' -------------------------------------------------------------------- 
         Public ReadOnly Property Items As Collection
             Get
-                Dim result As Collection = corrTrees
-                Return result
+                Return corrTrees
             End Get
         End Property
 
@@ -389,8 +384,7 @@ Namespace VisualPVT
         Public Overrides Function IsNeed(propID As VisualPVTCore.PVTEnum) As Boolean
             Dim arr As New ArrayList
             arr.AddRange(GetAllNeeded)
-            Dim result = arr.Contains(propID)
-            Return result
+            Return arr.Contains(propID)
         End Function
 
         ''' --------------------------------------------------------------------
@@ -424,7 +418,6 @@ Namespace VisualPVT
                         unit = f.Item(propID).UnitCurr
                         Exit For
                     End If
-                    v0 = Nothing
                 Next
 
                 With f.Item(propID)
@@ -442,7 +435,6 @@ Namespace VisualPVT
                     If v1.Inf = 0 And v1.Sup = 0 Or v1.Sup < v1.Inf Then Continue For
 
                     v1.ConvertTo(f.Item(id).UnitCurr)
-                    v1 = Nothing
                     With f.Item(id)
                         If .Inf = 0 And .Sup = 0 Then
                             .Inf = fluid.Item(id).Inf

@@ -444,8 +444,6 @@ Public Class CorrelationGui
         fluidPVT_ = _
             pvtIndexes_(i)
 
-        combo = Nothing
-
         ' The X property is supplied by the sweep itself, so any correlation selected for it is
         ' released.
         app_.UnUseCorr( _
@@ -586,7 +584,6 @@ Public Class CorrelationGui
                         dgvc.Value = .Inf
                     End If
                 End If
-                dgvc = Nothing
             End With
             If app_.GetRootFactory(pvt) Is Nothing Then
                 Continue For
