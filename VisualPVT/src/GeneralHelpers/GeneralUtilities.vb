@@ -33,14 +33,14 @@ Module GeneralUtilities
     End Function
 
     ''' <summary>
-    ''' Clamps X into [KiNho, LonHon], assuming KiNho &lt;= LonHon. For example, (5, 1, 3) gives 3
+    ''' Clamps X into [Lower, Upper], assuming Lower &lt;= Upper. For example, (5, 1, 3) gives 3
     ''' and (0, 1, 3) gives 1.
     ''' </summary>
-    Public Function MedianOfThree(ByVal X As Double, ByVal KiNho As Double, ByVal LonHon As Double) As Double
-        If X <= KiNho Then
-            Return KiNho
-        ElseIf LonHon <= X Then
-            Return LonHon
+    Public Function MedianOfThree(ByVal X As Double, ByVal Lower As Double, ByVal Upper As Double) As Double
+        If X <= Lower Then
+            Return Lower
+        ElseIf Upper <= X Then
+            Return Upper
         Else
             Return X
         End If

@@ -227,7 +227,7 @@ Public Class CorrelationTree
         If TempROTree Is Nothing And IsNeed(VisualPVTCore.PVTEnum.RO) Then
             fluid.Item(VisualPVTCore.PVTEnum.RO).CopyTo(fluid.Item(VisualPVTCore.PVTEnum.HO))
         End If
-        Dim Value As VisualPVTCore.Value = Nothing
+        Dim savedBO As VisualPVTCore.Value = Nothing
 
         ' Unless this node computes BO, BO is evaluated from a subtree if there is one, then
         ' cloned. It is restored after DoEvaluate, so children that overwrite BO do not leak into
@@ -242,14 +242,14 @@ Public Class CorrelationTree
                     Exit For
                 End If
             Next
-            Value = fluid.Item(VisualPVTCore.PVTEnum.BO).Clone()
+            savedBO = fluid.Item(VisualPVTCore.PVTEnum.BO).Clone()
         End If
 
         ' Children are evaluated depth first, then this node's own correlation.
         DoEvaluate(fluid)
 
         If Me.propID_ <> VisualPVTCore.PVTEnum.BO Then
-            Value.CopyTo(fluid.Item(VisualPVTCore.PVTEnum.BO))
+            savedBO.CopyTo(fluid.Item(VisualPVTCore.PVTEnum.BO))
         End If
 
         Return fluid.Val(mCorrelation.PropID)
