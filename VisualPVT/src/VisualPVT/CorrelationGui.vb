@@ -1026,8 +1026,8 @@ Public Class CorrelationGui
         End With
     End Sub
     ''' <summary>
-    ''' Removes the handlers added in input_EditingControlShowing so they do not stack on the reused editing
-    ''' control.
+    ''' Removes the handlers added in input_EditingControlShowing so they do not stack on the reused
+    ''' editing control.
     ''' </summary>
     Private Sub input_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles inputGrid_.CellEndEdit
         If Not cboTable_ Is Nothing Then
